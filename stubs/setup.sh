@@ -1,0 +1,25 @@
+#!/usr/bin/env bash
+# Machine setup for the project and its stand-ins (run as root, once per machine; safe to repeat):
+# Debian packages (mono, Xvfb, Japanese fonts and locale), and the localhost certificate of the mail-server
+# stand-in, made once and trusted by Mono with cert-sync.
+set -e
+cd "$(dirname "$0")"
+pkgs="mono-complete xvfb xauth fonts-ipafont locales openssl ca-certificates imagemagick"
+if ! dpkg -s $pkgs >/dev/null 2>&1; then
+  apt-get update
+  DEBIAN_FRONTEND=noninteractive apt-get install -y $pkgs
+fi
+if ! locale -a | grep -qi '^ja_JP.utf8$'; then
+  sed -i 's/^# *ja_JP.UTF-8 UTF-8/ja_JP.UTF-8 UTF-8/' /etc/locale.gen
+  locale-gen
+fi
+mkdir -p cert
+if [ ! -f cert/localhost.pfx ]; then
+  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=localhost \
+    -addext subjectAltName=DNS:localhost -keyout cert/key.pem -out cert/cert.pem 2>/dev/null
+  openssl pkcs12 -export -out cert/localhost.pfx -inkey cert/key.pem -in cert/cert.pem -passout pass: \
+    -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1
+fi
+# cert-sync keeps an older certificate of the same subject in its BTLS store: drop it first.
+rm -f "$HOME/.config/.mono/new-certs/Trust/$(openssl x509 -hash -noout -in cert/cert.pem).0"
+cert-sync --user cert/cert.pem >/dev/null
