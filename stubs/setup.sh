@@ -4,7 +4,7 @@
 # stand-in, made once and trusted by Mono with cert-sync.
 set -e
 cd "$(dirname "$0")"
-pkgs="mono-complete xvfb xauth fonts-ipafont locales openssl ca-certificates imagemagick"
+pkgs="mono-complete xvfb xauth fonts-ipafont locales openssl ca-certificates imagemagick sqlite3"
 if ! dpkg -s $pkgs >/dev/null 2>&1; then
   apt-get update
   DEBIAN_FRONTEND=noninteractive apt-get install -y $pkgs

@@ -1,10 +1,6 @@
 Public Class InitialProcedure
     '定義變數
     Const wIniFileName As String = "ini\ContactMailsys.ini"
-    '變更WritePrivateProfileString 
-    Public Declare Function WritePrivateProfileString Lib "KERNEL32.DLL" Alias "WritePrivateProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-    '變更GetPrivateProfileString 
-    Public Declare Function GetPrivateProfileString Lib "KERNEL32.DLL" Alias "GetPrivateProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefValue As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
     Public Function IniFileRead(ByVal SecName As String, ByVal KeyName As String, ByVal DefValue As String, ByVal stCurrentDir As String) As String
         Dim wAns As String
         Dim Bufsize As Integer

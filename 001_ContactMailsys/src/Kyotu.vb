@@ -29,6 +29,16 @@ Module Kyotu
 
     Public svMainText As String
 
+    ' 運用環境チェック：プログラムのフォルダから読み込むDLLの存在
+    Public Function isDLLExists() As Boolean
+        For Each wDll As String In New String() {"NonMailNet.dll", "System.Data.SqlServerCe.dll", "Kernel32.dll", "FelicaLib.dll"}
+            If System.IO.File.Exists(System.IO.Path.Combine(My.Application.Info.DirectoryPath, wDll)) = False Then
+                Return False
+            End If
+        Next
+        Return True
+    End Function
+
     ' ハードディスク番号
     Public Function VolumeSerialNumber() As String
         ' Always reads drive C:, whichever drive actually holds Windows.

@@ -30,14 +30,14 @@ Public Class MainForm
         Dim wNow As DateTime
         Dim wWeek As Integer
         Dim FileInfo As FileInfo
-        Dim FileSec As Security.AccessControl.FileSecurity
-        Dim FileRule As Security.AccessControl.FileSystemAccessRule
+        Dim FileSec As System.Security.AccessControl.FileSecurity
+        Dim FileRule As System.Security.AccessControl.FileSystemAccessRule
         If System.IO.Directory.Exists(wPathBK) = True Then
         Else
             FileInfo = New FileInfo(wPath)
             Try
                 FileSec = FileInfo.GetAccessControl()
-                FileRule = New Security.AccessControl.FileSystemAccessRule( _
+                FileRule = New System.Security.AccessControl.FileSystemAccessRule( _
                     "Users", _
                     System.Security.AccessControl.FileSystemRights.FullControl, _
                     System.Security.AccessControl.AccessControlType.Allow)
@@ -58,14 +58,14 @@ Public Class MainForm
         Dim wNow As DateTime
         Dim wWeek As Integer
         Dim FileInfo As FileInfo
-        Dim FileSec As Security.AccessControl.FileSecurity
-        Dim FileRule As Security.AccessControl.FileSystemAccessRule
+        Dim FileSec As System.Security.AccessControl.FileSecurity
+        Dim FileRule As System.Security.AccessControl.FileSystemAccessRule
         If System.IO.Directory.Exists(wPathBK) = True Then
         Else
             FileInfo = New FileInfo(wPath)
             Try
                 FileSec = FileInfo.GetAccessControl()
-                FileRule = New Security.AccessControl.FileSystemAccessRule( _
+                FileRule = New System.Security.AccessControl.FileSystemAccessRule( _
                     "Users", _
                     System.Security.AccessControl.FileSystemRights.FullControl, _
                     System.Security.AccessControl.AccessControlType.Allow)
@@ -533,14 +533,14 @@ JoinEnd:
 
     Public Shared Function IsInternetConnected() As Boolean
         ' FTPサーバーのURIを指定する
-        Dim uri As New Uri("ftp://www.ixtenix.jp/contactmail/payment/conectchek.txt")
+        Dim uri As New Uri(Kyotu.cstPaserver & "conectchek.txt")
 
         Try
             ' 要求を作成する
             Dim request As System.Net.FtpWebRequest = CType(System.Net.FtpWebRequest.Create(uri), System.Net.FtpWebRequest)
 
             ' リクエストの認証情報を設定
-            request.Credentials = New NetworkCredential("FTP_USER", "FTP_PASSWORD")
+            request.Credentials = New NetworkCredential(Kyotu.cstUserid, Kyotu.cstPass)
             ' メソッドとして MDTM を選ぶ
             request.Method = System.Net.WebRequestMethods.Ftp.GetDateTimestamp
 
@@ -584,13 +584,13 @@ JoinEnd:
         path = wPath & "\" & wUserName & wRunTextName
 
         ' FTPサーバーのURIを指定する
-        Dim uri As New Uri("ftp://www.ixtenix.jp/contactmail/runningiff/" & wUserName & wRunTextName)
+        Dim uri As New Uri(Kyotu.cstRunserver & wUserName & wRunTextName)
 
         ' 要求を作成する
         request = CType(FtpWebRequest.Create(uri), FtpWebRequest)
 
         ' リクエストの認証情報を設定
-        request.Credentials = New NetworkCredential("FTP_USER", "FTP_PASSWORD")
+        request.Credentials = New NetworkCredential(Kyotu.cstUserid, Kyotu.cstPass)
 
         ' メソッドとして STOR を選ぶ
         request.Method = WebRequestMethods.Ftp.UploadFile
@@ -904,7 +904,7 @@ JoinEnd:
     End Sub
 
     Private Sub 購入手続きOToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 購入手続きOToolStripMenuItem.Click
-        System.Diagnostics.Process.Start("http://www.ixtenix.jp/contactmail/order.html")
+        System.Diagnostics.Process.Start(Kyotu.cstOdserver)
     End Sub
 
     Private Sub ユーザーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ユーザーToolStripMenuItem.Click
@@ -913,7 +913,7 @@ JoinEnd:
     End Sub
 
     Private Sub 問い合せToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 問い合せToolStripMenuItem2.Click
-        System.Diagnostics.Process.Start("http://www.ixtenix.jp/contact")
+        System.Diagnostics.Process.Start(Kyotu.cstinquiry)
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
@@ -1376,13 +1376,13 @@ JoinEnd:
         Dim strBuffer As ArrayList = New ArrayList()
 
         ' FTPサーバーのURIを指定する
-        Dim uri As New Uri("ftp://www.ixtenix.jp/contactmail/newap/")
+        Dim uri As New Uri(Kyotu.cstUpserver)
 
         ' 要求を作成する
         request = CType(WebRequest.Create(uri), FtpWebRequest)
 
         ' リクエストの認証情報を設定
-        request.Credentials = New NetworkCredential("FTP_USER", "FTP_PASSWORD")
+        request.Credentials = New NetworkCredential(Kyotu.cstUserid, Kyotu.cstPass)
 
         ' コマンドに応じたメソッドを設定
         request.Method = WebRequestMethods.Ftp.ListDirectoryDetails
@@ -1428,7 +1428,7 @@ N1:
         Dim response As FtpWebResponse
 
         ' FTPサーバー上のファイルの更新日時を取得する
-        Dim uriString As String = "ftp://www.ixtenix.jp/contactmail/newap/" & wFilename
+        Dim uriString As String = Kyotu.cstUpserver & wFilename
         Dim downloadFileName As String = ""
 
         ' 対象ファイルのURIを指定する
@@ -1438,7 +1438,7 @@ N1:
         request = CType(WebRequest.Create(uri), FtpWebRequest)
 
         ' リクエストの認証情報を設定
-        request.Credentials = New NetworkCredential("FTP_USER", "FTP_PASSWORD")
+        request.Credentials = New NetworkCredential(Kyotu.cstUserid, Kyotu.cstPass)
 
         'メソッドとして MDTM を選ぶ
         request.Method = WebRequestMethods.Ftp.GetDateTimestamp

@@ -102,9 +102,9 @@ Public Class SQLinoutrecord
         Catch ex As Exception
 
 
-            ' Only an exception whose text starts with this fixed message is ignored, as the table
+            ' Only an exception whose message starts with this fixed text is ignored, as the table
             ' already exists; any other failure shows a message box and returns False.
-            If ex.ToString.Substring(0, 11) <> "指定されたテーブルは既" Then
+            If ex.Message.Substring(0, 11) <> "指定されたテーブルは既" Then
 
                 MsgBox("入退室履歴テーブル作成エラー　" & vbCrLf & vbCrLf & ErrorToString(), MsgBoxStyle.OkOnly, "あんしんメール入退室配信ソフト")
                 wret = False
