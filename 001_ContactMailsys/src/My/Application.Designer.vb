@@ -19,5 +19,14 @@ Namespace My
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = Global.ContactMailsys.MainForm
         End Sub
+
+        ' MainForm closes itself in Load on its error paths; Windows then just ends the program, while
+        ' Mono's Application.Run throws ObjectDisposedException for the closed form.
+        Protected Overrides Sub OnRun()
+            Try
+                MyBase.OnRun()
+            Catch ex As ObjectDisposedException When ex.ObjectName = GetType(Global.ContactMailsys.MainForm).FullName
+            End Try
+        End Sub
     End Class
 End Namespace
