@@ -1,10 +1,11 @@
 #!/usr/bin/env bash
 # Machine setup for the project and its stand-ins (run as root, once per machine; safe to repeat):
-# Debian packages (mono, Xvfb, Japanese fonts and locale), and the localhost certificate of the mail-server
+# Debian packages (mono, Xvfb, Japanese fonts and locale, help viewer, xdg-open), the vendor host
+# name in /etc/hosts, and the localhost certificate of the mail-server
 # stand-in, made once and trusted by Mono with cert-sync.
 set -e
 cd "$(dirname "$0")"
-pkgs="mono-complete xvfb xauth fonts-ipafont locales openssl ca-certificates imagemagick sqlite3"
+pkgs="mono-complete xvfb xauth fonts-ipafont locales openssl ca-certificates imagemagick sqlite3 xchm xdg-utils"
 if ! dpkg -s $pkgs >/dev/null 2>&1; then
   apt-get update
   DEBIAN_FRONTEND=noninteractive apt-get install -y $pkgs
@@ -13,6 +14,8 @@ if ! locale -a | grep -qi '^ja_JP.utf8$'; then
   sed -i 's/^# *ja_JP.UTF-8 UTF-8/ja_JP.UTF-8 UTF-8/' /etc/locale.gen
   locale-gen
 fi
+# Kyotu's vendor host name points at this machine (the FTP server stand-in).
+grep -q 'www.mailvendor.example' /etc/hosts || echo '127.0.0.1 www.mailvendor.example' >> /etc/hosts
 mkdir -p cert
 if [ ! -f cert/localhost.pfx ]; then
   openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=localhost \

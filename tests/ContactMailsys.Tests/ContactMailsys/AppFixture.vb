@@ -3,17 +3,30 @@ Imports ContactMailsys
 ''' <summary>
 ''' The program's data folder (Personal folder + Dormevel/ContactMailsys), laid out anew for each
 ''' test as the start command does; a folder that was there before the tests is put back at the end.
+''' The vendor's FTP server stand-in runs on port 21 over a folder of its own.
 ''' </summary>
 Public Class AppFixture
     Implements IDisposable
     Public Shared ReadOnly Data As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Dormevel", "ContactMailsys")
     Private Shared ReadOnly Kept As String = Data & ".before-tests"
+    Public ReadOnly Vendor As String = Path.Combine(Path.GetTempPath, "vendor_" & Path.GetRandomFileName, "contactmail")
+    Private Ftp As Net.Sockets.TcpListener
 
     Public Sub New()
         If Directory.Exists(Data) AndAlso Not Directory.Exists(Kept) Then Directory.Move(Data, Kept)
+        StartFtp()
+    End Sub
+
+    Public Sub StartFtp()
+        Ftp = Stubs.FtpServer.Start(Path.GetDirectoryName(Vendor), Kyotu.cstUserid, Kyotu.cstPass, 21)
+    End Sub
+
+    Public Sub StopFtp()
+        Ftp.Stop()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Ftp.Stop()
         If Directory.Exists(Data) Then Directory.Delete(Data, True)
         If Directory.Exists(Kept) Then Directory.Move(Kept, Data)
     End Sub
@@ -75,7 +88,8 @@ End Class
 
 ''' <summary>
 ''' Runs a job on forms on its own STA thread (so the program's default form instances are new),
-''' answers each message box it raises in turn (OK when no answer is left) and keeps their texts.
+''' answers each message box or other modal dialog it raises in turn (OK when no answer is left)
+''' and keeps their texts (a dialog's name for other dialogs).
 ''' </summary>
 Public Class Ui
     Public ReadOnly Messages As New List(Of String)
@@ -111,8 +125,9 @@ Public Class Ui
 
     Private Sub AnswerBoxes()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-            If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible Then
-                Messages.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+            If f.Visible AndAlso f.Modal Then
+                Dim text As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Messages.Add(If(text Is Nothing, f.Name, CStr(text.GetValue(f))))
                 f.DialogResult = If(Answers.Count > 0, Answers.Dequeue, DialogResult.OK)
             End If
         Next
