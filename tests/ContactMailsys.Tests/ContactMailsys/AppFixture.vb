@@ -11,11 +11,19 @@ Public Class AppFixture
     Private Shared ReadOnly Kept As String = Data & ".before-tests"
     Public ReadOnly Vendor As String = Path.Combine(Path.GetTempPath, "vendor_" & Path.GetRandomFileName, "contactmail")
     Private Ftp As Net.Sockets.TcpListener
+    ''' <summary>Where the mail-server stand-in (SMTP 587, SMTP over SSL 465) keeps what it receives.</summary>
+    Public ReadOnly Mailbox As String = Path.Combine(Path.GetTempPath, "mailbox_" & Path.GetRandomFileName)
 
     Public Sub New()
         If Directory.Exists(Data) AndAlso Not Directory.Exists(Kept) Then Directory.Move(Data, Kept)
         StartFtp()
+        Stubs.MailServer.Start(Mailbox, MailFixture.User, MailFixture.Pass, 587, 465, 0, 0, Path.Combine(MailFixture.RepoRoot, "stubs", "cert", "localhost.pfx"))
     End Sub
+
+    ''' <summary>The mails received so far, oldest first.</summary>
+    Public Function Mails() As List(Of Received)
+        Return Directory.GetFiles(Mailbox, "*.eml").OrderBy(Function(f) f).Select(Function(f) New Received(f)).ToList
+    End Function
 
     Public Sub StartFtp()
         Ftp = Stubs.FtpServer.Start(Path.GetDirectoryName(Vendor), Kyotu.cstUserid, Kyotu.cstPass, 21)
@@ -34,6 +42,9 @@ Public Class AppFixture
     ''' <summary>A fresh data folder: the shipped ini, the database made from the shipped schema, the backup folder.</summary>
     Public Sub Reset()
         If Directory.Exists(Data) Then Directory.Delete(Data, True)
+        For Each f As String In Directory.GetFiles(Mailbox)
+            File.Delete(f)
+        Next
         Dim src As String = Path.Combine(MailFixture.RepoRoot, "001_ContactMailsys", "src", "data")
         Directory.CreateDirectory(Path.Combine(Data, "ini"))
         Directory.CreateDirectory(Path.Combine(Data, "DBBackUp"))
@@ -49,11 +60,18 @@ Public Class AppFixture
     End Sub
 
     ''' <summary>The school master row, through the program's own SystemMst_Add.</summary>
-    Public Function SeedSchool(settingDaysAgo As Integer, Optional lastDay As String = Nothing) As SQLSysTemMst
+    Public Function SeedSchool(settingDaysAgo As Integer, Optional lastDay As String = Nothing, Optional port As Integer = 587) As SQLSysTemMst
         Dim s As New SQLSysTemMst
         s.mdb_PlnaName = "テスト塾"
-        s.mdb_MailInSubject = "入室のお知らせ"
-        s.mdb_MailOutSubject = "退室のお知らせ"
+        For Each k As String In {"In", "Out", "Correction", "Contact", "Regist"}
+            CallByName(s, "mdb_Mail" & k & "Subject", CallType.Let, k & "の件名")
+            CallByName(s, "mdb_Mail" & k & "Body", CallType.Let, k & "の本文")
+            CallByName(s, "mdb_Mail" & k & "Address", CallType.Let, MailFixture.User)
+            CallByName(s, "mdb_Mail" & k & "Host", CallType.Let, "localhost")
+            CallByName(s, "mdb_Mail" & k & "Port", CallType.Let, port)
+            CallByName(s, "mdb_Mail" & k & "User", CallType.Let, MailFixture.User)
+            CallByName(s, "mdb_Mail" & k & "Password", CallType.Let, MailFixture.Pass)
+        Next
         s.mdb_Timer2 = 1
         s.mdb_Timer3 = 5
         s.mdb_Color = "16777215"
@@ -81,6 +99,44 @@ Public Class AppFixture
     End Sub
 End Class
 
+''' <summary>A mail the stand-in kept: envelope recipients, decoded subject and body text.</summary>
+Public Class Received
+    Public ReadOnly Rcpt As New List(Of String)
+    Public ReadOnly Subject As String
+    Public ReadOnly Body As String
+
+    Public Sub New(file As String)
+        Dim raw As String = IO.File.ReadAllText(file, Encoding.ASCII)
+        Dim cut As Integer = raw.IndexOf(vbCrLf & vbCrLf)
+        Dim head As String = Regex.Replace(raw.Substring(0, cut), "\r\n[ \t]+", " ")
+        For Each m As Match In Regex.Matches(head, "^X-Envelope-To: <(.*)>", RegexOptions.Multiline)
+            Rcpt.Add(m.Groups(1).Value.TrimEnd(ChrW(13)))
+        Next
+        Subject = Regex.Replace(Regex.Match(head, "^Subject: ([^\r\n]*)", RegexOptions.Multiline).Groups(1).Value,
+                                "=\?([^?]+)\?([BbQq])\?([^?]*)\?=\s*", Function(w) Words(w.Groups(1).Value, w.Groups(2).Value, w.Groups(3).Value))
+        Dim charset As String = Regex.Match(head, "charset=""?([^"";\s]+)", RegexOptions.IgnoreCase).Groups(1).Value
+        Dim bytes() As Byte = Encoding.ASCII.GetBytes(raw.Substring(cut + 4))
+        If Regex.IsMatch(head, "Content-Transfer-Encoding: base64", RegexOptions.IgnoreCase) Then bytes = Convert.FromBase64String(raw.Substring(cut + 4))
+        Body = Encoding.GetEncoding(If(charset = "", "ISO-2022-JP", charset)).GetString(bytes)
+    End Sub
+
+    Private Shared Function Words(charset As String, kind As String, text As String) As String
+        If kind.ToUpper = "B" Then Return Encoding.GetEncoding(charset).GetString(Convert.FromBase64String(text))
+        Dim b As New List(Of Byte)
+        Dim i As Integer = 0
+        Do While i < text.Length
+            If text(i) = "="c Then
+                b.Add(Convert.ToByte(text.Substring(i + 1, 2), 16))
+                i += 3
+            Else
+                b.Add(CByte(AscW(If(text(i) = "_"c, " "c, text(i)))))
+                i += 1
+            End If
+        Loop
+        Return Encoding.GetEncoding(charset).GetString(b.ToArray)
+    End Function
+End Class
+
 <CollectionDefinition("app")>
 Public Class AppCollection
     Implements ICollectionFixture(Of AppFixture)
@@ -88,16 +144,16 @@ End Class
 
 ''' <summary>
 ''' Runs a job on forms on its own STA thread (so the program's default form instances are new),
-''' answers each message box or other modal dialog it raises in turn (OK when no answer is left)
-''' and keeps their texts (a dialog's name for other dialogs).
+''' answers each message box or other modal dialog it raises in turn (OK when no answer is left; a
+''' text answer is typed into an InputBox) and keeps their texts (a dialog's name or title for others).
 ''' </summary>
 Public Class Ui
     Public ReadOnly Messages As New List(Of String)
-    Private ReadOnly Answers As New Queue(Of DialogResult)
+    Private ReadOnly Answers As New Queue(Of Object)
 
-    Public Shared Function Run(job As Action(Of Ui), ParamArray answers() As DialogResult) As Ui
+    Public Shared Function Run(job As Action(Of Ui), ParamArray answers() As Object) As Ui
         Dim u As New Ui
-        For Each a As DialogResult In answers
+        For Each a As Object In answers
             u.Answers.Enqueue(a)
         Next
         Dim err As Exception = Nothing
@@ -127,8 +183,13 @@ Public Class Ui
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If f.Visible AndAlso f.Modal Then
                 Dim text As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                Messages.Add(If(text Is Nothing, f.Name, CStr(text.GetValue(f))))
-                f.DialogResult = If(Answers.Count > 0, Answers.Dequeue, DialogResult.OK)
+                Messages.Add(If(text IsNot Nothing, CStr(text.GetValue(f)), If(f.Name <> "", f.Name, f.Text)))
+                Dim a As Object = If(Answers.Count > 0, Answers.Dequeue, DialogResult.OK)
+                If TypeOf a Is String Then
+                    f.Controls.OfType(Of TextBox).First.Text = CStr(a)
+                    a = DialogResult.OK
+                End If
+                f.DialogResult = CType(a, DialogResult)
             End If
         Next
     End Sub
