@@ -563,13 +563,11 @@ Public Class CardMaintenance
         Try
             wMailAddress = ""
             If Me.TextMail1.Text <> "" Then
-                ' The text box decides whether an address is included, but the address sent is the
-                ' one held in CradIDAccess, not the box text.
-                If IsValidMailAddress(CradIDAccess.mdb_Mail1) Then
-                    wMailAddress = CradIDAccess.mdb_Mail1
+                If IsValidMailAddress(Me.TextMail1.Text) Then
+                    wMailAddress = Me.TextMail1.Text
                 Else
 
-                    wMailAddress = CreateMailAddress(CradIDAccess.mdb_Mail1)
+                    wMailAddress = CreateMailAddress(Me.TextMail1.Text)
                 End If
             End If
             If Me.TextMail2.Text <> "" Then
@@ -577,11 +575,11 @@ Public Class CardMaintenance
                     wMailAddress = wMailAddress & ","
                 End If
 
-                If IsValidMailAddress(CradIDAccess.mdb_Mail2) Then
-                    wMailAddress = wMailAddress & CradIDAccess.mdb_Mail2
+                If IsValidMailAddress(Me.TextMail2.Text) Then
+                    wMailAddress = wMailAddress & Me.TextMail2.Text
                 Else
 
-                    wMailAddress = wMailAddress & CreateMailAddress(CradIDAccess.mdb_Mail2)
+                    wMailAddress = wMailAddress & CreateMailAddress(Me.TextMail2.Text)
 
                 End If
 
@@ -591,44 +589,44 @@ Public Class CardMaintenance
                     wMailAddress = wMailAddress & ","
                 End If
 
-                If IsValidMailAddress(CradIDAccess.mdb_Mail3) Then
-                    wMailAddress = wMailAddress & CradIDAccess.mdb_Mail3
+                If IsValidMailAddress(Me.TextMail3.Text) Then
+                    wMailAddress = wMailAddress & Me.TextMail3.Text
                 Else
 
-                    wMailAddress = wMailAddress & CreateMailAddress(CradIDAccess.mdb_Mail3)
+                    wMailAddress = wMailAddress & CreateMailAddress(Me.TextMail3.Text)
                 End If
             End If
             If Me.TextMail4.Text <> "" Then
                 If wMailAddress.Length <> 0 Then
                     wMailAddress = wMailAddress & ","
                 End If
-                If IsValidMailAddress(CradIDAccess.mdb_Mail4) Then
-                    wMailAddress = wMailAddress & CradIDAccess.mdb_Mail4
+                If IsValidMailAddress(Me.TextMail4.Text) Then
+                    wMailAddress = wMailAddress & Me.TextMail4.Text
                 Else
 
-                    wMailAddress = wMailAddress & CreateMailAddress(CradIDAccess.mdb_Mail4)
+                    wMailAddress = wMailAddress & CreateMailAddress(Me.TextMail4.Text)
                 End If
             End If
             If Me.TextMail5.Text <> "" Then
                 If wMailAddress.Length <> 0 Then
                     wMailAddress = wMailAddress & ","
                 End If
-                If IsValidMailAddress(CradIDAccess.mdb_Mail5) Then
-                    wMailAddress = wMailAddress & CradIDAccess.mdb_Mail5
+                If IsValidMailAddress(Me.TextMail5.Text) Then
+                    wMailAddress = wMailAddress & Me.TextMail5.Text
                 Else
 
-                    wMailAddress = wMailAddress & CreateMailAddress(CradIDAccess.mdb_Mail5)
+                    wMailAddress = wMailAddress & CreateMailAddress(Me.TextMail5.Text)
                 End If
             End If
             If Me.TextMail6.Text <> "" Then
                 If wMailAddress.Length <> 0 Then
                     wMailAddress = wMailAddress & ","
                 End If
-                If IsValidMailAddress(CradIDAccess.mdb_Mail6) Then
-                    wMailAddress = wMailAddress & CradIDAccess.mdb_Mail6
+                If IsValidMailAddress(Me.TextMail6.Text) Then
+                    wMailAddress = wMailAddress & Me.TextMail6.Text
                 Else
 
-                    wMailAddress = wMailAddress & CreateMailAddress(CradIDAccess.mdb_Mail6)
+                    wMailAddress = wMailAddress & CreateMailAddress(Me.TextMail6.Text)
                 End If
             End If
 

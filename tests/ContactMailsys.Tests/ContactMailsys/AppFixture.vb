@@ -89,6 +89,7 @@ Public Class AppFixture
     ''' <summary>A student, through the program's own CardID_Add.</summary>
     Public Sub SeedStudent(cardNo As String, name As String, x As Integer, y As Integer, Optional inRoom As String = "", Optional outRoom As String = "")
         Dim c As New SQLCardID
+        c.Mdb_Init()
         c.mdb_CardNo = cardNo
         c.mdb_Name = name
         c.mdb_InRoom = inRoom
