@@ -87,16 +87,20 @@ Public Class AppFixture
     End Function
 
     ''' <summary>A student, through the program's own CardID_Add.</summary>
-    Public Sub SeedStudent(cardNo As String, name As String, x As Integer, y As Integer, Optional inRoom As String = "", Optional outRoom As String = "")
+    Public Sub SeedStudent(cardNo As String, name As String, x As Integer, y As Integer, Optional inRoom As String = "", Optional outRoom As String = "",
+                           Optional cardId As String = Nothing, Optional mail As String = "")
         Dim c As New SQLCardID
         c.Mdb_Init()
+        c.mdb_Mail1 = mail
+        c.mdb_InOutMailSend1 = CStr(mail <> "")
+        c.mdb_NoticeMailSend1 = CStr(mail <> "")
         c.mdb_CardNo = cardNo
         c.mdb_Name = name
         c.mdb_InRoom = inRoom
         c.mdb_OutRoom = outRoom
         c.mdb_LocationX = x
         c.mdb_LocationY = y
-        Assert.True(c.CardID_Add(cardNo))
+        Assert.True(c.CardID_Add(If(cardId, cardNo)))
     End Sub
 End Class
 
@@ -201,6 +205,15 @@ Public Class Ui
             Application.DoEvents()
             Thread.Sleep(20)
         Next
+    End Sub
+
+    ''' <summary>Lets the forms and their timers run for the given time.</summary>
+    Public Shared Sub Wait(ms As Integer)
+        Dim until As Date = Date.Now.AddMilliseconds(ms)
+        Do While Date.Now < until
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
     End Sub
 
     ''' <summary>The main window as the program makes it (its default instance), shown.</summary>
