@@ -1,11 +1,11 @@
 #!/usr/bin/env bash
 # Machine setup for the project and its stand-ins (run as root, once per machine; safe to repeat):
-# Debian packages (mono, Xvfb, Japanese fonts and locale, help viewer, xdg-open), the vendor host
-# name in /etc/hosts, and the localhost certificate of the mail-server
+# Debian packages (mono, Xvfb, Japanese fonts and locale, help viewer, xdg-open, CUPS with cups-pdf),
+# the PDF printer as the default printer, the vendor host name in /etc/hosts, and the localhost certificate of the mail-server
 # stand-in, made once and trusted by Mono with cert-sync.
 set -e
 cd "$(dirname "$0")"
-pkgs="mono-complete xvfb xauth fonts-ipafont locales openssl ca-certificates imagemagick sqlite3 xchm xdg-utils"
+pkgs="mono-complete xvfb xauth fonts-ipafont locales openssl ca-certificates imagemagick sqlite3 xchm xdg-utils cups printer-driver-cups-pdf"
 if ! dpkg -s $pkgs >/dev/null 2>&1; then
   apt-get update
   DEBIAN_FRONTEND=noninteractive apt-get install -y $pkgs
@@ -14,6 +14,11 @@ if ! locale -a | grep -qi '^ja_JP.utf8$'; then
   sed -i 's/^# *ja_JP.UTF-8 UTF-8/ja_JP.UTF-8 UTF-8/' /etc/locale.gen
   locale-gen
 fi
+# CUPS with the PDF printer (cups-pdf, output in ~/PDF) as the default printer, for 入退室リスト.
+pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
+for i in 1 2 3 4 5 6 7 8 9 10; do lpstat -r >/dev/null 2>&1 && break; sleep 1; done
+lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
+lpoptions -d PDF >/dev/null
 # Kyotu's vendor host name points at this machine (the FTP server stand-in).
 grep -q 'www.mailvendor.example' /etc/hosts || echo '127.0.0.1 www.mailvendor.example' >> /etc/hosts
 mkdir -p cert

@@ -585,11 +585,11 @@ Public Class CancelInOut
     ''' CheckOutCorrection　クリック
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub CheckOutCorrection_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CheckOutCorrection.MouseClick
+    Private Sub CheckOutCorrection_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CheckOutCorrection.MouseDown, CheckOutCorrection.MouseClick
         '取り消し区分クリア
         If CheckOutCancel.Checked = True Then CheckOutCancel.Checked = False
-        ' This handler runs on MouseClick, after Correction has toggled, so RadioOutChanged sees
-        ' the new state.
+        ' This handler runs on MouseDown and again on MouseClick, after Correction has toggled, so
+        ' RadioOutChanged ends with the new state.
         RadioOutChanged()
     End Sub
 End Class

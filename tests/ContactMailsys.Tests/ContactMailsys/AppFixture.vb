@@ -155,6 +155,7 @@ End Class
 Public Class Ui
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly Answers As New Queue(Of Object)
+    Private ReadOnly Seen As New Dictionary(Of Form, Integer)
 
     Public Shared Function Run(job As Action(Of Ui), ParamArray answers() As Object) As Ui
         Dim u As New Ui
@@ -186,7 +187,14 @@ Public Class Ui
 
     Private Sub AnswerBoxes()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-            If f.Visible AndAlso f.Modal Then
+            ' A dialog is answered on the third tick that sees it shown, so it has drawn itself.
+            If Not (f.Visible AndAlso f.Modal) Then
+                Seen.Remove(f)
+                Continue For
+            End If
+            Seen(f) = If(Seen.ContainsKey(f), Seen(f), 0) + 1
+            If Seen(f) = 3 Then
+                Seen.Remove(f)
                 Dim text As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(If(text IsNot Nothing, CStr(text.GetValue(f)), If(f.Name <> "", f.Name, f.Text)))
                 Dim a As Object = If(Answers.Count > 0, Answers.Dequeue, DialogResult.OK)
