@@ -39,6 +39,8 @@ Public Class SchoolMasterTests
                                  Assert.Equal("登録", f.LabelMode.Text)
                                  Fill(f)
                                  f.PanelColor.BackColor = Drawing.Color.FromArgb(255, 200, 100)
+                                 GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                                     .Invoke(f.PanelColor, {EventArgs.Empty})
                                  f.BtnUpdate.PerformClick()
                                  Assert.True(f.IsDisposed)
                                  Assert.Equal("さくら塾", main.LabelPlnaName.Text)
@@ -50,8 +52,8 @@ Public Class SchoolMasterTests
                                  f.TextPlnaName.Text = "さくら塾 本校"
                                  f.BtnUpdate.PerformClick()
                                  Assert.Equal("さくら塾 本校", main.LabelPlnaName.Text)
-                             End Sub, DialogResult.Yes, DialogResult.Yes)
-        Assert.Equal(2, u.Messages.Count)
+                             End Sub, DialogResult.OK, DialogResult.Yes, DialogResult.Yes)
+        Assert.Equal(3, u.Messages.Count)
         Dim s As New SQLSysTemMst
         s.SystemMst_Get()
         Assert.Equal("さくら塾 本校", s.mdb_PlnaName)
