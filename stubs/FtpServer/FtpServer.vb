@@ -72,8 +72,6 @@ Public Class FtpServer
                 Case "PASS"
                     logged = name = User AndAlso arg = Pass
                     Send(stm, If(logged, "230 Logged in", "530 Login incorrect"))
-                Case "SYST"
-                    Send(stm, "215 UNIX Type: L8")
                 Case "PWD"
                     Send(stm, "257 """ & cwd & """")
                 Case "CWD"
@@ -84,7 +82,7 @@ Public Class FtpServer
                     Else
                         Send(stm, "550 No such directory")
                     End If
-                Case "TYPE", "OPTS", "NOOP"
+                Case "TYPE", "OPTS"
                     Send(stm, "200 OK")
                 Case "PORT"
                     Dim n() As String = arg.Split(","c)
@@ -95,17 +93,16 @@ Public Class FtpServer
                     passive.Start()
                     Dim p As Integer = CType(passive.LocalEndpoint, IPEndPoint).Port
                     Send(stm, "227 Entering Passive Mode (127,0,0,1," & (p \ 256) & "," & (p Mod 256) & ")")
-                Case "MDTM", "SIZE"
+                Case "MDTM"
                     Dim f As String = Local(Combine(cwd, arg))
                     If File.Exists(f) Then
-                        Send(stm, "213 " & If(cmd = "MDTM", File.GetLastWriteTimeUtc(f).ToString("yyyyMMddHHmmss"), New FileInfo(f).Length.ToString))
+                        Send(stm, "213 " & File.GetLastWriteTimeUtc(f).ToString("yyyyMMddHHmmss"))
                     Else
                         Send(stm, "550 File not found")
                     End If
-                Case "LIST", "NLST", "STOR", "RETR"
-                    Dim target As String = Local(Combine(cwd, If(arg.StartsWith("-"), "", arg)))
-                    If (cmd = "RETR" AndAlso Not File.Exists(target)) OrElse (cmd <> "STOR" AndAlso cmd <> "RETR" AndAlso Not Directory.Exists(target)) _
-                        OrElse (cmd = "STOR" AndAlso Not Directory.Exists(Path.GetDirectoryName(target))) Then
+                Case "LIST", "STOR"
+                    Dim target As String = Local(Combine(cwd, arg))
+                    If Not Directory.Exists(If(cmd = "LIST", target, Path.GetDirectoryName(target))) Then
                         Send(stm, "550 Not found")
                         Continue Do
                     End If
@@ -124,11 +121,8 @@ Public Class FtpServer
                             Using fs As FileStream = File.Create(target)
                                 ds.CopyTo(fs)
                             End Using
-                        ElseIf cmd = "RETR" Then
-                            Dim b() As Byte = File.ReadAllBytes(target)
-                            ds.Write(b, 0, b.Length)
                         Else
-                            Dim b() As Byte = Encoding.UTF8.GetBytes(Listing(target, cmd = "LIST"))
+                            Dim b() As Byte = Encoding.UTF8.GetBytes(Listing(target))
                             ds.Write(b, 0, b.Length)
                         End If
                     End Using
@@ -143,18 +137,14 @@ Public Class FtpServer
         Loop
     End Sub
 
-    ''' <summary>One line a file; LIST's lines put the name at column 61.</summary>
-    Private Shared Function Listing(dir As String, details As Boolean) As String
+    ''' <summary>One Unix-style line a file, the name at column 61.</summary>
+    Private Shared Function Listing(dir As String) As String
         Dim sb As New StringBuilder
         For Each f As String In Directory.GetFiles(dir).OrderBy(Function(x) x)
             Dim fi As New FileInfo(f)
-            If details Then
-                Dim head As String = "-rw-r--r--   1 ftp      ftp      " & fi.Length.ToString.PadLeft(14) & " " &
-                    fi.LastWriteTimeUtc.ToString("MMM dd HH:mm", Globalization.CultureInfo.InvariantCulture)
-                sb.Append(head.PadRight(61)).Append(fi.Name).Append(vbCrLf)
-            Else
-                sb.Append(fi.Name).Append(vbCrLf)
-            End If
+            Dim head As String = "-rw-r--r--   1 ftp      ftp      " & fi.Length.ToString.PadLeft(14) & " " &
+                fi.LastWriteTimeUtc.ToString("MMM dd HH:mm", Globalization.CultureInfo.InvariantCulture)
+            sb.Append(head.PadRight(61)).Append(fi.Name).Append(vbCrLf)
         Next
         Return sb.ToString
     End Function

@@ -71,8 +71,6 @@ Public Class MailServer
             Select Case cmd
                 Case "EHLO"
                     Send(stm, "250-localhost" & vbCrLf & If(tls, "", "250-STARTTLS" & vbCrLf) & "250-AUTH LOGIN PLAIN CRAM-MD5" & vbCrLf & "250 OK")
-                Case "HELO", "NOOP"
-                    Send(stm, "250 OK")
                 Case "STARTTLS"
                     If tls Then
                         Send(stm, "503 TLS already active")
@@ -115,9 +113,6 @@ Public Class MailServer
                     End SyncLock
                     rcpt.Clear()
                     Send(stm, "250 OK queued")
-                Case "RSET"
-                    rcpt.Clear()
-                    Send(stm, "250 OK")
                 Case "QUIT"
                     Send(stm, "221 Bye")
                     Return

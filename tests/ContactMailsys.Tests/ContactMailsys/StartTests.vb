@@ -106,4 +106,24 @@ Public Class StartTests
         Assert.Equal("", s.mdb_RegistrationDate)
         Assert.Equal("", s.mdb_HDVolNo)
     End Sub
+
+    <Fact>
+    Public Sub UserRegist_ReleaseClearsRegistration()
+        Dim s As SQLSysTemMst = App.SeedSchool(100)
+        s.mdb_UserCD = "U0001"
+        s.mdb_RegistrationDate = "20260101"
+        s.SystemMst_UpDate()
+        Dim u As Ui = Ui.Run(Sub(ui)
+                                 Dim f As MainForm = Ui.ShowMain()
+                                 Assert.DoesNotContain("試用", f.Text)
+                                 f.ユーザーToolStripMenuItem.PerformClick()
+                                 Dim r As UserRegist = Global.ContactMailsys.My.MyProject.Forms.UserRegist
+                                 Assert.Equal("U0001", r.TextUserCD.Text)
+                                 r.BtnRelease.PerformClick()
+                                 Assert.Equal("", r.TextUserCD.Text)
+                             End Sub, DialogResult.Yes)
+        Assert.Equal("　ユーザー登録を解除しました。　", u.Messages(1))
+        s.SystemMst_Get()
+        Assert.Equal("", s.mdb_UserCD & s.mdb_RegistrationDate)
+    End Sub
 End Class
