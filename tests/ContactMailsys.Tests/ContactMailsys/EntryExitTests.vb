@@ -30,14 +30,33 @@ Public Class EntryExitTests
     End Function
 
     ''' <summary>Puts the card on the reader (or takes it off) and lets the polling timer see it.</summary>
-    Private Sub Touch(idm As String, Optional ms As Integer = 1300)
-        File.WriteAllText(Reader, idm)
+    Private Shared Sub Touch(idm As String, Optional ms As Integer = 1300)
+        File.WriteAllText(Environment.GetEnvironmentVariable("FELICA_READER"), idm)
         Ui.Wait(ms)
     End Sub
 
     <Fact>
     Public Sub CardTouch_EntryExitReEntryWithMailsAndRepeatGuard()
         Seed(True)
+        ' The job runs as the program does: in a process of its own from the exe's folder, which an
+        ' exception on a background thread ends (the entry/exit sound loads on one); the test host survives it.
+        Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & GetType(EntryExitTests).Assembly.Location & """") With {
+            .UseShellExecute = False, .RedirectStandardError = True, .WorkingDirectory = Path.GetDirectoryName(GetType(MainForm).Assembly.Location)})
+        Dim err As String = p.StandardError.ReadToEnd
+        p.WaitForExit()
+        Assert.True(p.ExitCode = 0, err)
+        Dim m As List(Of Received) = App.Mails
+        Assert.Equal({"Inの件名", "Outの件名", "Inの件名"}, m.Select(Function(x) x.Subject))
+        Assert.Equal({"parent@example.com"}, m(0).Rcpt)
+        Assert.Equal("入室　山田" & vbCrLf & "Inの本文", m(0).Body)
+        Dim c As New SQLCardID
+        c.CardID_Get(Card)
+        Assert.Equal(Format(Date.Now, "HH:mm"), c.mdb_InRoom)
+        Assert.Equal("", c.mdb_OutRoom)
+    End Sub
+
+    ''' <summary>Entry, a repeat touch inside the guard, exit, entry again (run by Program.Main).</summary>
+    Public Shared Sub CardTouchJob()
         Dim u As Ui = Ui.Run(Sub(ui)
                                  Dim f As MainForm = Start()
                                  Touch(Card)
@@ -46,7 +65,6 @@ Public Class EntryExitTests
                                  Assert.Equal(Drawing.Color.Gold, f.PanelInfo.Controls(Card).BackColor)
                                  Touch(Card, 1000)
                                  Assert.Equal("1", f.LabelInCnt.Text)
-                                 Assert.Equal(1, App.Mails.Count)
                                  Touch("", 2200)
                                  Touch(Card)
                                  Assert.Equal("退室", f.LabelInOutRoom.Text)
@@ -58,14 +76,6 @@ Public Class EntryExitTests
                                  Assert.Equal("2", f.LabelInCnt.Text)
                              End Sub, DialogResult.Yes)
         Assert.Single(u.Messages)
-        Dim m As List(Of Received) = App.Mails
-        Assert.Equal({"Inの件名", "Outの件名", "Inの件名"}, m.Select(Function(x) x.Subject))
-        Assert.Equal({"parent@example.com"}, m(0).Rcpt)
-        Assert.Equal("入室　山田" & vbCrLf & "Inの本文", m(0).Body)
-        Dim c As New SQLCardID
-        c.CardID_Get(Card)
-        Assert.Equal(Format(Date.Now, "HH:mm"), c.mdb_InRoom)
-        Assert.Equal("", c.mdb_OutRoom)
     End Sub
 
     <Fact>
