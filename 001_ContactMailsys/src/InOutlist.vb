@@ -98,7 +98,10 @@ Public Class InOutlist
         If wPrint = False Then
             PrintPreviewDialog.WindowState = FormWindowState.Maximized
             PrintPreviewDialog.Document = PrintDocument
+            ' The preview's controller stays on the document under Mono; 印刷 gets the document's own back.
+            Dim wController As System.Drawing.Printing.PrintController = PrintDocument.PrintController
             PrintPreviewDialog.ShowDialog()
+            PrintDocument.PrintController = wController
         Else
             If PrintDialog.ShowDialog = DialogResult.OK Then
                 PrintDocument.Print()

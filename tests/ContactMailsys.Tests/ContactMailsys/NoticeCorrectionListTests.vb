@@ -285,17 +285,30 @@ Public Class NoticeCorrectionListTests
         Assert.Equal({"PrintPreviewDialog", "PrintPreviewDialog", "　　　対象のデータが有りません。　"}, u.Messages.OrderBy(Function(m) m, StringComparer.Ordinal))
     End Sub
     <Fact>
-    Public Sub List_PrintsThroughPrintDialogToPrinter()
+    Public Sub List_PrintsAfterPreviewThroughPrintDialogToPrinter()
         App.SeedSchool(10)
         SeedRecords(2)
         Dim pdf As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
-        Dim before As Integer = If(Directory.Exists(pdf), Directory.GetFiles(pdf).Length, 0)
-        Dim u As Ui = Ui.Run(Sub(ui) OpenList(Ui.ShowMain()).BtnPrint.PerformClick())
-        Assert.Single(u.Messages)
+        Directory.CreateDirectory(pdf)
+        Dim before() As String = Directory.GetFiles(pdf)
+        Dim u As Ui = Ui.Run(Sub(ui)
+                                 Dim f As InOutlist = OpenList(Ui.ShowMain())
+                                 f.BtnPreview.PerformClick()
+                                 f.BtnPrint.PerformClick()
+                             End Sub)
+        Assert.Equal(2, u.Messages.Count)
+        ' The printed list read back with poppler's pdftotext (which comes with CUPS): the rows hold the
+        ' exit times 17:01 and 17:02 (the text comes out split after their first digit).
+        Dim text As String = ""
         Dim until As Date = Date.Now.AddSeconds(30)
-        Do Until (Directory.Exists(pdf) AndAlso Directory.GetFiles(pdf).Length > before) OrElse Date.Now > until
-            Thread.Sleep(200)
+        Do Until text.Contains("7:02") OrElse Date.Now > until
+            Thread.Sleep(500)
+            For Each f As String In Directory.GetFiles(pdf).Except(before)
+                Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & f & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                text = p.StandardOutput.ReadToEnd
+            Next
         Loop
-        Assert.True(Directory.GetFiles(pdf).Length > before)
+        Assert.Contains("7:01", text)
+        Assert.Contains("7:02", text)
     End Sub
 End Class
