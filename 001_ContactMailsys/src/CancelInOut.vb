@@ -85,10 +85,13 @@ Public Class CancelInOut
             Me.TextName.Text = Me.CradIDAccess.mdb_Name
             '入室時間
             If CradIDAccess.mdb_InRoom = "" Then
-                ' With no entry time recorded there is nothing to cancel. The time boxes stay
-                ' disabled until Correction is ticked.
+                ' With no entry time recorded there is nothing to cancel, and the time boxes show
+                ' 0:0. They stay disabled until Correction is ticked.
                 CheckInCancel.Enabled = False
+                NumericInTimeHH.Text = "0"
+                NumericInTimeMM.Text = "0"
             Else
+                CheckInCancel.Enabled = True
                 ' A non-empty time must be at least five characters in "HH:MM" layout, or
                 ' Substring throws.
                 NumericInTimeHH.Text = CradIDAccess.mdb_InRoom.Substring(0, 2)
@@ -99,7 +102,10 @@ Public Class CancelInOut
             '退室時間
             If CradIDAccess.mdb_OutRoom = "" Then
                 CheckOutCancel.Enabled = False
+                NumericOutTimeHH.Text = "0"
+                NumericOutTimeMM.Text = "0"
             Else
+                CheckOutCancel.Enabled = True
                 NumericOutTimeHH.Text = CradIDAccess.mdb_OutRoom.Substring(0, 2)
                 NumericOutTimeMM.Text = CradIDAccess.mdb_OutRoom.Substring(3, 2)
             End If
@@ -171,7 +177,10 @@ Public Class CancelInOut
                     '入室時間
                     If CradIDAccess.mdb_InRoom = "" Then
                         CheckInCancel.Enabled = False
+                        NumericInTimeHH.Text = "0"
+                        NumericInTimeMM.Text = "0"
                     Else
+                        CheckInCancel.Enabled = True
                         NumericInTimeHH.Text = CradIDAccess.mdb_InRoom.Substring(0, 2)
                         NumericInTimeMM.Text = CradIDAccess.mdb_InRoom.Substring(3, 2)
                     End If
@@ -180,7 +189,10 @@ Public Class CancelInOut
                     '退室時間
                     If CradIDAccess.mdb_OutRoom = "" Then
                         CheckOutCancel.Enabled = False
+                        NumericOutTimeHH.Text = "0"
+                        NumericOutTimeMM.Text = "0"
                     Else
+                        CheckOutCancel.Enabled = True
                         NumericOutTimeHH.Text = CradIDAccess.mdb_OutRoom.Substring(0, 2)
                         NumericOutTimeMM.Text = CradIDAccess.mdb_OutRoom.Substring(3, 2)
                     End If
@@ -224,6 +236,8 @@ Public Class CancelInOut
     Public Shared Function CreateMailAddress(ByVal address As String) As String
         Dim ret() As String =
             address.Split(New Char() {"@"c}, 2)
+        ' An address without "@" reaches no one, so it gives no recipient.
+        If ret.Length < 2 Then Return ""
         Return """" + ret(0) + """@" + ret(1)
     End Function
     '****************************************************************************
@@ -238,42 +252,42 @@ Public Class CancelInOut
         If CradIDAccess.mdb_InOutMailSend1 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail1) = True Then
                 mail.To.Add(New MailAddress(CradIDAccess.mdb_Mail1))
-            Else
+            ElseIf CradIDAccess.mdb_Mail1.Contains("@") Then
                 mail.To.Add(CreateMailAddress(CradIDAccess.mdb_Mail1))
             End If
         End If
         If CradIDAccess.mdb_InOutMailSend2 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail2) = True Then
                 mail.To.Add(New MailAddress(CradIDAccess.mdb_Mail2))
-            Else
+            ElseIf CradIDAccess.mdb_Mail2.Contains("@") Then
                 mail.To.Add(CreateMailAddress(CradIDAccess.mdb_Mail2))
             End If
         End If
         If CradIDAccess.mdb_InOutMailSend3 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail3) = True Then
                 mail.To.Add(New MailAddress(CradIDAccess.mdb_Mail3))
-            Else
+            ElseIf CradIDAccess.mdb_Mail3.Contains("@") Then
                 mail.To.Add(CreateMailAddress(CradIDAccess.mdb_Mail3))
             End If
         End If
         If CradIDAccess.mdb_InOutMailSend4 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail4) = True Then
                 mail.To.Add(New MailAddress(CradIDAccess.mdb_Mail4))
-            Else
+            ElseIf CradIDAccess.mdb_Mail4.Contains("@") Then
                 mail.To.Add(CreateMailAddress(CradIDAccess.mdb_Mail4))
             End If
         End If
         If CradIDAccess.mdb_InOutMailSend5 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail5) = True Then
                 mail.To.Add(New MailAddress(CradIDAccess.mdb_Mail5))
-            Else
+            ElseIf CradIDAccess.mdb_Mail5.Contains("@") Then
                 mail.To.Add(CreateMailAddress(CradIDAccess.mdb_Mail5))
             End If
         End If
         If CradIDAccess.mdb_InOutMailSend6 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail6) = True Then
                 mail.To.Add(New MailAddress(CradIDAccess.mdb_Mail6))
-            Else
+            ElseIf CradIDAccess.mdb_Mail6.Contains("@") Then
                 mail.To.Add(CreateMailAddress(CradIDAccess.mdb_Mail6))
             End If
         End If
@@ -293,6 +307,7 @@ Public Class CancelInOut
             SystemMstAccess.mdb_MailCorrectionUser, _
             SystemMstAccess.mdb_MailCorrectionPassword)
         smtp.DeliveryMethod = SmtpDeliveryMethod.Network
+        smtp.EnableSsl = True
         ' SMTPサーバを使ってメール送信
         smtp.Send(mail)
         mail.Dispose()
@@ -480,11 +495,15 @@ Public Class CancelInOut
         ' Mail goes out only after CardID_UpDate returns True.
         If Me.CradIDAccess.CardID_UpDate(Mode.Modify, Me.TextCardID.Text) Then
             'ＳＭＴＰポートが２５番・５８７番の場合
-            If SystemMstAccess.mdb_MailInPort = 25 Or SystemMstAccess.mdb_MailInPort = 587 Then
-                SendMail(ws)
-            Else
-                SendMail465(ws)
-            End If
+            Try
+                If SystemMstAccess.mdb_MailCorrectionPort = 25 Or SystemMstAccess.mdb_MailCorrectionPort = 587 Then
+                    SendMail(ws)
+                Else
+                    SendMail465(ws)
+                End If
+            Catch ex As Exception
+                MessageBox.Show(" 訂正メールの配信に失敗しました。　" & ex.Message, "あんしんメール入退室配信ソフト")
+            End Try
         End If
         ' This runs whether or not the update and mail succeeded. wTitle holds the last ticked
         ' action, so an exit action overrides an entry one, and it is empty when nothing is

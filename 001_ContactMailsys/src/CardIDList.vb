@@ -267,6 +267,7 @@ Public Class CardIDList
         ' empty.
         BS.DataSource = NextReder
         DataGridView.DataSource = BS
+        NextReder.Close()
     End Sub
 
     Private Sub BtnClose_Click(sender As Object, e As EventArgs) Handles BtnClose.Click

@@ -398,6 +398,9 @@ Public Class CardMaintenance
                         CradIDAccess.CardID_UpDate(1, Me.TextCardNo.Text)
                     End If
                 End If
+            Else
+                ' The lookup failed and has shown its error, so nothing was stored.
+                Exit Sub
             End If
             ' LabelMode decides whether MainForm gets a new label or an existing one is renamed.
             ' New labels fill wLabel_iy from 0 to 9 and then move to the next wLabel_ix. For
@@ -540,6 +543,7 @@ Public Class CardMaintenance
             sc.Credentials = New System.Net.NetworkCredential(SystemMstAccess.mdb_MailRegistUser, SystemMstAccess.mdb_MailRegistPassword)
 
             sc.DeliveryMethod = System.Net.Mail.SmtpDeliveryMethod.Network
+            sc.EnableSsl = True
 
             'SmtpClientオブジェクトを使ってメールを送信する
             sc.Send(mm)
@@ -671,12 +675,13 @@ Public Class CardMaintenance
         ' those read at load.
         If (SystemMstAccess.SystemMst_Get() = False) Then
             Me.Close()
+            Exit Sub
         End If
 
 
         ' SmtpClient has no implicit-SSL mode. Ports 25 and 587 therefore use System.Net.Mail, and
         ' any other port uses NonMailNet with SSL and LOGIN authentication.
-        If SystemMstAccess.mdb_MailInPort = 25 Or SystemMstAccess.mdb_MailInPort = 587 Then
+        If SystemMstAccess.mdb_MailRegistPort = 25 Or SystemMstAccess.mdb_MailRegistPort = 587 Then
             SendMail()
         Else
             SendMail465()

@@ -113,7 +113,7 @@ Public Class InOutlist
     Private Function Youbi_Get(ByVal wDt As Date) As String
         Dim WWyobi As String
         ' First character of the system-language weekday name, used as a one-character label.
-        WWyobi = WeekdayName(Weekday(wDt, vbSunday), False, FirstDayOfWeek.System)
+        WWyobi = WeekdayName(Weekday(wDt, vbSunday), False, FirstDayOfWeek.Sunday)
         Return WWyobi.Substring(0, 1)
     End Function
 
@@ -244,6 +244,7 @@ Public Class InOutlist
 
             dtTbl = SQLinoutrecordAccess.InOutrecordNext_Read(txtym.Text)
             If dtTbl.Read = False Then
+                dtTbl.Close()
                 MessageBox.Show("　　　対象のデータが有りません。　", "あんしんメール入退室配信ソフト")
                 e.HasMorePages = False
                 Exit Sub
@@ -293,6 +294,7 @@ Public Class InOutlist
                         wNk = "E"
                         wYokoCnt = 6
                         wPageCnt = 0
+                        dtTbl.Close()
                         Exit Do
                     End If
                 Loop

@@ -21,9 +21,9 @@ Public Class InitialProcedure
     Public Function IniFileWrite(ByVal SecName As String, ByVal KeyName As String, ByVal Param As String) As Integer
         Dim vAns As Integer
         Dim wFileName As String
-        ' Unlike IniFileRead, this uses the relative class constant, not a path built from the
-        ' program folder.
-        wFileName = wIniFileName
+        ' The same file IniFileRead reads: the data folder (Personal folder + cstDBName) + the
+        ' class constant.
+        wFileName = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & cstDBName & "\" & wIniFileName
         vAns = WritePrivateProfileString(SecName, KeyName, Param, wFileName)
         ' Nonzero means the write succeeded; zero means it failed.
         IniFileWrite = vAns

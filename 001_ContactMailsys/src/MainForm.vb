@@ -103,6 +103,7 @@ Public Class MainForm
         If wProcessing = True Then
             MessageBox.Show("　　既に起動しています。　タスクバーに隠れていることが予測出来ます。　　")
             Me.Close()
+            Exit Sub
         End If
         '----
         LabelInOutRoom.Text = ""
@@ -258,18 +259,21 @@ JoinEnd:
                                         ExcuteCase = "入室"
                                         wIn = Val(LabelInCnt.Text) + 1
                                         wOutCnt = Val(LabelOutCnt.Text)
+                                        InOutrecord_Put("1")
                                     Else
                                         If CradIDAccess.mdb_OutRoom = "" Then
                                             CradIDAccess.mdb_OutRoom = Format(Date.Now, "HH:mm")
                                             ExcuteCase = "退室"
                                             wIn = Val(LabelInCnt.Text)
                                             wOutCnt = Val(LabelOutCnt.Text) + 1
+                                            InOutrecord_Put("3")
                                         Else
                                             CradIDAccess.mdb_InRoom = Format(Date.Now, "HH:mm")
                                             CradIDAccess.mdb_OutRoom = ""
                                             ExcuteCase = "入室"
                                             wIn = Val(LabelInCnt.Text) + 1
                                             wOutCnt = Val(LabelOutCnt.Text)
+                                            InOutrecord_Put("1")
                                         End If
                                     End If
                                     Timer3.Stop()
@@ -282,8 +286,8 @@ JoinEnd:
                                         CradIDAccess.mdb_InOutMailSend5 = True Or _
                                         CradIDAccess.mdb_InOutMailSend6 = True Then
                                         If LabelReaderIff.Visible = False Then
-                                            If SystemMstAccess.mdb_MailInPort = 25 Or _
-                                                       SystemMstAccess.mdb_MailInPort = 587 Then
+                                            If If(ExcuteCase = "入室", SystemMstAccess.mdb_MailInPort, SystemMstAccess.mdb_MailOutPort) = 25 Or _
+                                                       If(ExcuteCase = "入室", SystemMstAccess.mdb_MailInPort, SystemMstAccess.mdb_MailOutPort) = 587 Then
                                                 SendMail(ExcuteCase, CradIDAccess.mdb_Name)
                                             Else
                                                 SendMail465(ExcuteCase, CradIDAccess.mdb_Name)
@@ -421,6 +425,7 @@ JoinEnd:
             System.Net.Mail.DeliveryNotificationOptions.OnSuccess Or _
             System.Net.Mail.DeliveryNotificationOptions.Delay
         sc.DeliveryMethod = System.Net.Mail.SmtpDeliveryMethod.Network
+        sc.EnableSsl = True
         sc.Send(email)
         email.Dispose()
     End Sub
@@ -1041,6 +1046,8 @@ JoinEnd:
         Me.SuspendLayout()
         wRecord = CradIDAccess.CardIDNext_Read
         If wRecord.Read() = False Then
+            wRecord.Close()
+            Me.ResumeLayout(False)
             Exit Sub
         End If
         Do
@@ -1053,6 +1060,7 @@ JoinEnd:
                 iy = iy + 1
             End If
         Loop While wRecord.Read()
+        wRecord.Close()
         wLabel_ix = ix
         wLabel_iy = iy
         Me.ResumeLayout(False)
@@ -1341,12 +1349,17 @@ JoinEnd:
                             CradIDAccess.mdb_InOutMailSend5 = True Or _
                             CradIDAccess.mdb_InOutMailSend6 = True Then
                             If LabelReaderIff.Visible = False Then
-                                If SystemMstAccess.mdb_MailInPort = 25 Or _
-                                           SystemMstAccess.mdb_MailInPort = 587 Then
-                                    SendMail(wInRoom, CradIDAccess.mdb_Name)
-                                Else
-                                    SendMail465(wInRoom, CradIDAccess.mdb_Name)
-                                End If
+                                Try
+                                    If If(wInRoom = "入室", SystemMstAccess.mdb_MailInPort, SystemMstAccess.mdb_MailOutPort) = 25 Or _
+                                               If(wInRoom = "入室", SystemMstAccess.mdb_MailInPort, SystemMstAccess.mdb_MailOutPort) = 587 Then
+                                        SendMail(wInRoom, CradIDAccess.mdb_Name)
+                                    Else
+                                        SendMail465(wInRoom, CradIDAccess.mdb_Name)
+                                    End If
+                                Catch ex As Exception
+                                    SystemStop()
+                                    MessageBox.Show("　システム環境エラー　システムを停止します。　", "あんしんメール入退室配信ソフト")
+                                End Try
                             End If
                         End If
                         LabelNameColor(CradIDAccess.mdb_CardID, wInRoom, CradIDAccess.mdb_InRoom, CradIDAccess.mdb_OutRoom)
@@ -1418,6 +1431,8 @@ JoinEnd:
 
 N1:
         ' 例外が発生した時の処理
+        If Not sr Is Nothing Then sr.Close()
+        If Not response Is Nothing Then response.Close()
         strBuffer.Clear()
 
         Return strBuffer
@@ -1448,12 +1463,12 @@ N1:
         '閉じる
         response.Close()
 
-        FTPUpDateGet = response.LastModified
+        FTPUpDateGet = response.LastModified.ToString("yyyy/MM/dd HH:mm:ss")
 
         Exit Function
 N1:
         FTPUpDateGet = ""
-        FTPUpDateGet = response.LastModified
+        If Not response Is Nothing Then FTPUpDateGet = response.LastModified.ToString("yyyy/MM/dd HH:mm:ss")
 
 
     End Function
@@ -1463,7 +1478,7 @@ N1:
 
         MyUpDateGet = ""
         dtUpDate = System.IO.File.GetLastWriteTime(wFilename)
-        MyUpDateGet = dtUpDate
+        MyUpDateGet = dtUpDate.ToString("yyyy/MM/dd HH:mm:ss")
     End Function
     Private Sub ProcessStart(ByVal stCurrentDir As String)
         System.Diagnostics.Process.Start(stCurrentDir & "\ApplicationCopy.exe")

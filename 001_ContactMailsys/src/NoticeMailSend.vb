@@ -129,6 +129,7 @@ Public Class NoticeMailSend
         client.Port = CInt(SystemMstAccess.mdb_MailContactPort)
         client.Credentials = New System.Net.NetworkCredential(SystemMstAccess.mdb_MailContactUser, SystemMstAccess.mdb_MailContactPassword)
         client.DeliveryMethod = System.Net.Mail.SmtpDeliveryMethod.Network
+        client.EnableSsl = True
         client.Send(wMail)
         wMail.Dispose()
         Return wRet
@@ -241,6 +242,7 @@ Public Class NoticeMailSend
 
         rs = CradIDAccess.CardIDNext_Read()
         If rs.Read() = False Then
+            rs.Close()
             Exit Sub
         End If
         Do
@@ -275,14 +277,19 @@ Public Class NoticeMailSend
                         wMailAddress(j) = ""
                     Next
                 End If
-                ' This path always uses SendMail, whatever port is set. In "Send" mode SendMail
-                ' returns True unless it throws, so an exception, not the return value, ends the
-                ' loop.
-                If SendMail("Send", rs("Name").ToString) = False Then
+                ' Ports 25 and 587 go through SendMail, any other port through SendMail465. In
+                ' "Send" mode both return True unless they throw, so an exception, not the return
+                ' value, ends the loop.
+                If SystemMstAccess.mdb_MailContactPort = 25 Or SystemMstAccess.mdb_MailContactPort = 587 Then
+                    If SendMail("Send", rs("Name").ToString) = False Then
+                        Exit Do
+                    End If
+                ElseIf SendMail465("Send", rs("Name").ToString) = False Then
                     Exit Do
                 End If
             End If
         Loop While rs.Read()
+        rs.Close()
         MessageBox.Show(" お知らせメールを配信しました。　", "あんしんメール入退室配信ソフト")
     End Sub
     Private Sub Send1HomeAddress()
@@ -317,7 +324,7 @@ Public Class NoticeMailSend
                 End If
                 ' Ports 25 and 587 go through System.Net.Mail. Any other port is handed to
                 ' SendMail465.
-                If SystemMstAccess.mdb_MailInPort = 25 Or SystemMstAccess.mdb_MailInPort = 587 Then
+                If SystemMstAccess.mdb_MailContactPort = 25 Or SystemMstAccess.mdb_MailContactPort = 587 Then
                     If SendMail("Send", CradIDAccess.mdb_Name) = False Then
                         Exit Sub
                     End If
@@ -330,6 +337,8 @@ Public Class NoticeMailSend
                 MessageBox.Show(" 配信アドレス取得エラー。　", "あんしんメール入退室配信ソフト")
                 Exit Sub
             End If
+        Else
+            Exit Sub
         End If
         MessageBox.Show(" お知らせメールを配信しました。　", "あんしんメール入退室配信ソフト")
 
@@ -352,11 +361,15 @@ Public Class NoticeMailSend
             Exit Sub
         End If
         ' Index 0 is the all-families entry, which ComboAddress_Set adds first.
-        If ComboAddress.SelectedIndex = 0 Then
-            SendAllAddress()
-        Else
-            Send1HomeAddress()
-        End If
+        Try
+            If ComboAddress.SelectedIndex = 0 Then
+                SendAllAddress()
+            Else
+                Send1HomeAddress()
+            End If
+        Catch ex As Exception
+            MessageBox.Show(" お知らせメールの配信に失敗しました。　" & ex.Message, "あんしんメール入退室配信ソフト")
+        End Try
     End Sub
     Private Sub BtnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClose.Click
         Me.Close()
@@ -380,16 +393,22 @@ Public Class NoticeMailSend
             Exit Sub
         End If
         ' The placeholder name shows where the family name goes when the name option is on. The
-        ' test always uses SendMail.
-        If SendMail("TEST", "○○○○") = True Then
-            MessageBox.Show(" テストメールを配信しました。　", "あんしんメール入退室配信ソフト")
-        End If
+        ' test goes by the port as the sends do.
+        Try
+            If If(SystemMstAccess.mdb_MailContactPort = 25 Or SystemMstAccess.mdb_MailContactPort = 587, _
+                  SendMail("TEST", "○○○○"), SendMail465("TEST", "○○○○")) = True Then
+                MessageBox.Show(" テストメールを配信しました。　", "あんしんメール入退室配信ソフト")
+            End If
+        Catch ex As Exception
+            MessageBox.Show(" テストメールの配信に失敗しました。　" & ex.Message, "あんしんメール入退室配信ソフト")
+        End Try
     End Sub
     Private Sub ComboAddress_Set()
         Dim rs As SqlCeDataReader
 
         rs = CradIDAccess.CardIDNext_Read()
         If rs.Read() = False Then
+            rs.Close()
             Exit Sub
         End If
         ' Added only when at least one card row exists. With no cards the list stays empty, and
@@ -407,6 +426,7 @@ Public Class NoticeMailSend
                 Me.ComboAddress.Items.Add(CType(rs("CardNo").ToString, String).PadLeft(4, "0"c) & "  " & CType(rs("Name").ToString, String) & "さん　のお家")
             End If
         Loop While rs.Read()
+        rs.Close()
         With ComboAddress
             ' The list starts on the all-families entry.
             .Text = .GetItemText(.Items(0))

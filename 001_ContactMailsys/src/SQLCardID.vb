@@ -378,9 +378,9 @@ Public Class SQLCardID
    End Function
 
    ''' <summary>
-   ''' The returned reader still needs the open connection, so cn is neither closed nor disposed
-   ''' here. The caller owns the reader and must close it. The result is Nothing if opening or
-   ''' querying fails.
+   ''' The returned reader still needs the open connection, so cn is closed here only on failure.
+   ''' The caller owns the reader and must close it, which closes the connection too. The result
+   ''' is Nothing if opening or querying fails.
    ''' </summary>
    Public Function CardIDNext_Read() As SqlCeDataReader
        Dim cn As New SqlCeConnection
@@ -398,7 +398,7 @@ Public Class SQLCardID
 
            od.CommandText = "SELECT * FROM CardIff"
 
-           dr = od.ExecuteReader
+           dr = od.ExecuteReader(CommandBehavior.CloseConnection)
            od.Dispose()
 
            ' Mdb_Init has already cleared the properties. Rows come only through this reader and
@@ -408,6 +408,7 @@ Public Class SQLCardID
        Catch ex As Exception
            MsgBox("生徒マスタ順読み込みエラー　" & vbCrLf & vbCrLf & ErrorToString(), _
                        MsgBoxStyle.OkOnly, "あんしんメール入退室配信ソフト")
+           cn.Close()
        Finally
        End Try
 

@@ -789,7 +789,7 @@ Public Class SQLSysTemMst
                 sqlSendStringBuilder += ", MailInSubject = ''"
             End If
 
-            If Not String.IsNullOrEmpty(mdb_MailInSubject) Then
+            If Not String.IsNullOrEmpty(mdb_MailInBody) Then
                 sqlSendStringBuilder += ", MailInBody = '" & SqlQuote(mdb_MailInBody) & "'"
             Else
                 sqlSendStringBuilder += ", MailInBody = ''"
@@ -834,7 +834,7 @@ Public Class SQLSysTemMst
                 sqlSendStringBuilder += ", MailOutSubject = ''"
             End If
 
-            If Not String.IsNullOrEmpty(mdb_MailOutSubject) Then
+            If Not String.IsNullOrEmpty(mdb_MailOutBody) Then
                 sqlSendStringBuilder += ", MailOutBody = '" & SqlQuote(mdb_MailOutBody) & "'"
             Else
                 sqlSendStringBuilder += ", MailOutBody = ''"
@@ -877,7 +877,7 @@ Public Class SQLSysTemMst
                 sqlSendStringBuilder += ", MailCorrectionSubject = ''"
             End If
 
-            If Not String.IsNullOrEmpty(mdb_MailCorrectionSubject) Then
+            If Not String.IsNullOrEmpty(mdb_MailCorrectionBody) Then
                 sqlSendStringBuilder += ", MailCorrectionBody = '" & SqlQuote(mdb_MailCorrectionBody) & "'"
             Else
                 sqlSendStringBuilder += ", MailCorrectionBody = ''"
@@ -920,7 +920,7 @@ Public Class SQLSysTemMst
                 sqlSendStringBuilder += ", MailContactSubject = ''"
             End If
 
-            If Not String.IsNullOrEmpty(mdb_MailContactSubject) Then
+            If Not String.IsNullOrEmpty(mdb_MailContactBody) Then
                 sqlSendStringBuilder += ", MailContactBody = '" & SqlQuote(mdb_MailContactBody) & "'"
             Else
                 sqlSendStringBuilder += ", MailContactBody = ''"
@@ -962,7 +962,7 @@ Public Class SQLSysTemMst
                 sqlSendStringBuilder += ", MailRegistSubject = ''"
             End If
 
-            If Not String.IsNullOrEmpty(mdb_MailRegistSubject) Then
+            If Not String.IsNullOrEmpty(mdb_MailRegistBody) Then
                 sqlSendStringBuilder += ", MailRegistBody = '" & SqlQuote(mdb_MailRegistBody) & "'"
             Else
                 sqlSendStringBuilder += ", MailRegistBody = ''"

@@ -148,6 +148,7 @@ Public Class SQLinoutrecord
 
             dr = cmi.ExecuteReader()
             cmi.Dispose()
+            wret = True
 
         Catch ex As Exception
 
@@ -197,7 +198,8 @@ Public Class SQLinoutrecord
 
         Try
 
-            ' The connection is not closed here because the returned reader reads through it.
+            ' The connection is not closed here because the returned reader reads through it;
+            ' closing the reader closes it.
             cn.ConnectionString = cstOleDB
             cn.Open()
 
@@ -209,13 +211,14 @@ Public Class SQLinoutrecord
             cmS.Parameters.AddWithValue("@wymwe", wymwe)
             cmS.Parameters.AddWithValue("@wymwd", wymwd)
 
-            dr = cmS.ExecuteReader()
+            dr = cmS.ExecuteReader(CommandBehavior.CloseConnection)
             cmS.Dispose()
             retdr = dr
 
         Catch ex As Exception
 
             MsgBox("入退室履歴順読み込みエラー　" & vbCrLf & vbCrLf & ErrorToString(), MsgBoxStyle.OkOnly, "あんしんメール入退室配信ソフト")
+            cn.Close()
             Return Nothing
 
         Finally

@@ -318,8 +318,10 @@ Public Class SystemMaintenance
                         ByVal wAddress As String, ByVal wHost As String, ByVal wPort As Integer, _
                         ByVal wUser As String, ByVal wPassword As String, ByVal wMsg As String) As Boolean
 
-        ' Returns False only when the prompt is cancelled or the address is rejected. A failed
-        ' send throws from sc.Send instead of returning False.
+        ' Returns False when the prompt is cancelled, the address is rejected or the send fails;
+        ' a failed send is reported in a message box. Ports other than 25 and 587 go through
+        ' SendMail465, as the real sends do.
+        If wPort <> 25 And wPort <> 587 Then Return SendMail465(wSubJect, wBody, wAddress, wHost, wPort, wUser, wPassword, wMsg)
         SendMail = True
 
         ' This form is TopMost. It is lowered while the InputBox is open so the prompt can appear
@@ -376,18 +378,24 @@ Public Class SystemMaintenance
             wUser, wPassword)
 
         sc.DeliveryMethod = Net.Mail.SmtpDeliveryMethod.Network
+        sc.EnableSsl = True
 
         'メール送信(同期)
-        sc.Send(msg)
-
-        ' The message is disposed only after Send returns; if Send throws, this line is not
-        ' reached.
-        msg.Dispose()
+        Try
+            sc.Send(msg)
+        Catch ex As Exception
+            MessageBox.Show(" テストメールの配信に失敗しました。　" & ex.Message, "あんしんメール入退室配信ソフト")
+            SendMail = False
+        Finally
+            ' The message and the client are disposed whether or not Send throws.
+            msg.Dispose()
+            sc.Dispose()
+        End Try
 
     End Function
     ''' <summary>
     ''' Uses the same prompt and body rules as SendMail, but sends through NonMailClass.SmtpSend
-    ''' with "LOGIN" and "SSL". It returns False only when the address prompt is rejected.
+    ''' with "LOGIN" and "SSL". It returns False when the address prompt is rejected or the send fails.
     ''' </summary>
     Function SendMail465(ByVal wSubJect As String, ByVal wBody As String, _
                         ByVal wAddress As String, ByVal wHost As String, ByVal wPort As Integer, _
@@ -422,10 +430,15 @@ Public Class SystemMaintenance
         End If
 
         'メール送信
-        NonMailClass.SmtpSend(wHost, wPort, _
-                        wUser, wPassword, _
-                        wAddress, SendMeilAdoress, "", "", _
-                        wSubJect, SendMailBody, "", "LOGIN", True, "SSL")
+        Try
+            NonMailClass.SmtpSend(wHost, wPort, _
+                            wUser, wPassword, _
+                            wAddress, SendMeilAdoress, "", "", _
+                            wSubJect, SendMailBody, "", "LOGIN", True, "SSL")
+        Catch ex As Exception
+            MessageBox.Show(" テストメールの配信に失敗しました。　" & ex.Message, "あんしんメール入退室配信ソフト")
+            SendMail465 = False
+        End Try
 
     End Function
 

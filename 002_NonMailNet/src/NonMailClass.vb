@@ -411,9 +411,9 @@ Public Class NonMailClass
 
             Else
                 datas = datas & body
-                ' A line that is exactly a single dot is doubled, so the server does not read it
-                ' as the end of DATA.
-                datas = datas.Replace(vbCrLf & "." & vbCrLf, vbCrLf & ".." & vbCrLf)
+                ' Every line that starts with a dot gets one more (dot-stuffing), so the server
+                ' neither reads a lone dot as the end of DATA nor drops a leading dot.
+                datas = datas.Replace(vbCrLf & ".", vbCrLf & "..")
             End If
 
             ' Data lines get no reply until the final dot, so nothing is read here.
@@ -562,10 +562,9 @@ Public Class NonMailClass
 
     Private Function SMTP_Base64(str As String, mode As Integer, hank As Boolean) As String
         If str <> "" Then
-            ' Text whose characters each take one byte in Shift_JIS is sent as is, with line
-            ' breaks turned into spaces so a header value stays on one line. Anything else becomes
-            ' an encoded word in CHARSET.
-            If hank = False AndAlso str.Length = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(str) Then
+            ' ASCII-only text is sent as is, with line breaks turned into spaces so a header
+            ' value stays on one line. Anything else becomes an encoded word in CHARSET.
+            If hank = False AndAlso str.Length = System.Text.Encoding.UTF8.GetByteCount(str) Then
                 Return str.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ")
             End If
 
@@ -931,8 +930,10 @@ Public Class NonMailClass
                     If bcod = "" Then bcod = "SJIS"
                     body = POP_QuotedPrintable(body, bcod)
                 Else
-                    ' Any other encoding: every ".." becomes ".".
-                    body = body.Replace("..", ".")
+                    ' Any other encoding: a dot doubled at the start of a line (dot-stuffing)
+                    ' becomes one.
+                    body = body.Replace(vbCrLf & "..", vbCrLf & ".")
+                    If body.StartsWith("..") Then body = body.Substring(1)
                 End If
             End If
 
@@ -1202,6 +1203,9 @@ Public Class NonMailClass
         ratcc = ratcc.Replace("=" & vbCrLf, "")
         ratcc = ratcc.Replace("=" & vbCr, "")
         ratcc = ratcc.Replace("=" & vbLf, "")
+
+        ' A literal "%" or "+" is escaped first, so UrlDecode gives it back unchanged.
+        ratcc = ratcc.Replace("%", "%25").Replace("+", "%2B")
 
         pcnt = 0
         pstr = 0

@@ -137,9 +137,13 @@ Public Class FtpServer
         Loop
     End Sub
 
-    ''' <summary>One Unix-style line a file, the name at column 61.</summary>
+    ''' <summary>One Unix-style line a folder, then a file, the name at column 61.</summary>
     Private Shared Function Listing(dir As String) As String
         Dim sb As New StringBuilder
+        For Each d As String In Directory.GetDirectories(dir).OrderBy(Function(x) x)
+            sb.Append(("drwxr-xr-x   1 ftp      ftp      " & "0".PadLeft(14) & " " &
+                Directory.GetLastWriteTimeUtc(d).ToString("MMM dd HH:mm", Globalization.CultureInfo.InvariantCulture)).PadRight(61)).Append(Path.GetFileName(d)).Append(vbCrLf)
+        Next
         For Each f As String In Directory.GetFiles(dir).OrderBy(Function(x) x)
             Dim fi As New FileInfo(f)
             Dim head As String = "-rw-r--r--   1 ftp      ftp      " & fi.Length.ToString.PadLeft(14) & " " &

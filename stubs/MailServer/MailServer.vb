@@ -53,7 +53,7 @@ Public Class MailServer
 
     Private Function Secure(ns As NetworkStream) As Stream
         Dim ssl As New SslStream(ns, False)
-        ssl.AuthenticateAsServer(Cert, False, SslProtocols.Tls12, False)
+        ssl.AuthenticateAsServer(Cert, False, SslProtocols.Tls Or SslProtocols.Tls11 Or SslProtocols.Tls12, False)
         Return ssl
     End Function
 
@@ -95,7 +95,8 @@ Public Class MailServer
                     End If
                     Send(stm, "354 End data with <CR><LF>.<CR><LF>")
                     Dim msg As New MemoryStream
-                    Dim head As String = "Return-Path: <" & from & ">" & vbCrLf
+                    ' The trace line names the protocol as servers do: ESMTPS when the session ran over TLS.
+                    Dim head As String = "Return-Path: <" & from & ">" & vbCrLf & "Received: by localhost with " & If(tls, "ESMTPS", "ESMTP") & vbCrLf
                     For Each r As String In rcpt
                         head &= "X-Envelope-To: <" & r & ">" & vbCrLf
                     Next

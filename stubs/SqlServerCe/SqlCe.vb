@@ -83,6 +83,13 @@ Public Class SqlCeCommand
                    End Function)
     End Function
 
+    ''' <summary>The same; with CloseConnection, closing the reader closes the connection.</summary>
+    Public Function ExecuteReader(behavior As CommandBehavior) As SqlCeDataReader
+        Dim dr As SqlCeDataReader = ExecuteReader()
+        If behavior = CommandBehavior.CloseConnection Then dr.Connection = Inner.Connection
+        Return dr
+    End Function
+
     Private Shared Function Run(Of T)(job As Func(Of T)) As T
         Try
             Return job()
@@ -118,6 +125,11 @@ Public Class SqlCeDataReader
     Implements ComponentModel.IListSource
     Private ReadOnly Table As DataTable
     Private Row As Integer = -1
+    Friend Connection As SqliteConnection
+
+    Public Sub Close()
+        If Connection IsNot Nothing Then Connection.Close()
+    End Sub
 
     Friend Sub New(rows As DataTable)
         Table = rows

@@ -86,6 +86,14 @@ Public Class AppFixture
         Return s
     End Function
 
+    ''' <summary>Gives the entry mail the other port, so a route taken by the wrong setting fails.</summary>
+    Public Sub OtherInPort(port As Integer)
+        Dim s As New SQLSysTemMst
+        s.SystemMst_Get()
+        s.mdb_MailInPort = If(port = 587, 465, 587)
+        s.SystemMst_UpDate()
+    End Sub
+
     ''' <summary>A student, through the program's own CardID_Add.</summary>
     Public Sub SeedStudent(cardNo As String, name As String, x As Integer, y As Integer, Optional inRoom As String = "", Optional outRoom As String = "",
                            Optional cardId As String = Nothing, Optional mail As String = "")
@@ -104,11 +112,12 @@ Public Class AppFixture
     End Sub
 End Class
 
-''' <summary>A mail the stand-in kept: envelope recipients, decoded subject and body text.</summary>
+''' <summary>A mail the stand-in kept: envelope recipients, whether it came over TLS, decoded subject and body text.</summary>
 Public Class Received
     Public ReadOnly Rcpt As New List(Of String)
     Public ReadOnly Subject As String
     Public ReadOnly Body As String
+    Public ReadOnly Tls As Boolean
 
     Public Sub New(file As String)
         Dim raw As String = IO.File.ReadAllText(file, Encoding.ASCII)
@@ -117,6 +126,7 @@ Public Class Received
         For Each m As Match In Regex.Matches(head, "^X-Envelope-To: <(.*)>", RegexOptions.Multiline)
             Rcpt.Add(m.Groups(1).Value.TrimEnd(ChrW(13)))
         Next
+        Tls = head.Contains("Received: by localhost with ESMTPS")
         Subject = Regex.Replace(Regex.Match(head, "^Subject: ([^\r\n]*)", RegexOptions.Multiline).Groups(1).Value,
                                 "=\?([^?]+)\?([BbQq])\?([^?]*)\?=\s*", Function(w) Words(w.Groups(1).Value, w.Groups(2).Value, w.Groups(3).Value))
         Dim charset As String = Regex.Match(head, "charset=""?([^"";\s]+)", RegexOptions.IgnoreCase).Groups(1).Value

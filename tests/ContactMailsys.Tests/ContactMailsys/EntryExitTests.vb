@@ -14,8 +14,9 @@ Public Class EntryExitTests
     End Sub
 
     ''' <summary>The school with 1 s card polling and a 2 s repeat guard; one student with in/out mail on.</summary>
-    Private Sub Seed(cardReader As Boolean, Optional port As Integer = 587)
+    Private Sub Seed(cardReader As Boolean, Optional port As Integer = 587, Optional outPort As Integer = 0)
         Dim s As SQLSysTemMst = App.SeedSchool(10, port:=port)
+        If outPort <> 0 Then s.mdb_MailOutPort = outPort
         s.mdb_CardReader = CStr(cardReader)
         s.mdb_Timer3 = 2
         s.SystemMst_UpDate()
@@ -35,9 +36,20 @@ Public Class EntryExitTests
         Ui.Wait(ms)
     End Sub
 
+    ''' <summary>The entry/exit history rows of this month: card, kind (1 entry, 3 exit), day.</summary>
+    Private Shared Function Records() As List(Of String)
+        Dim rows As New List(Of String)
+        Dim r As System.Data.SqlServerCe.SqlCeDataReader = New SQLinoutrecord().InOutrecordNext_Read(Format(Date.Now, "yyyy/MM"))
+        Do While r.Read()
+            rows.Add(r("CardId").ToString & r("InOutkbn").ToString & r("InDay").ToString)
+        Loop
+        Return rows
+    End Function
+
     <Fact>
     Public Sub CardTouch_EntryExitReEntryWithMailsAndRepeatGuard()
-        Seed(True)
+        ' Exit mails go out over SSL (465), entry mails over STARTTLS (587).
+        Seed(True, outPort:=465)
         ' The job runs as the program does: in a process of its own from the exe's folder, which an
         ' exception on a background thread ends (the entry/exit sound loads on one); the test host survives it.
         Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & GetType(EntryExitTests).Assembly.Location & """") With {
@@ -48,11 +60,14 @@ Public Class EntryExitTests
         Dim m As List(Of Received) = App.Mails
         Assert.Equal({"Inの件名", "Outの件名", "Inの件名"}, m.Select(Function(x) x.Subject))
         Assert.Equal({"parent@example.com"}, m(0).Rcpt)
+        Assert.True(m(0).Tls)
         Assert.Equal("入室　山田" & vbCrLf & "Inの本文", m(0).Body)
         Dim c As New SQLCardID
         c.CardID_Get(Card)
         Assert.Equal(Format(Date.Now, "HH:mm"), c.mdb_InRoom)
         Assert.Equal("", c.mdb_OutRoom)
+        Dim day As String = Format(Date.Now, "yyyyMMdd")
+        Assert.Equal({Card & "1" & day, Card & "1" & day, Card & "3" & day}, Records())
     End Sub
 
     ''' <summary>Entry, a repeat touch inside the guard, exit, entry again (run by Program.Main).</summary>
@@ -131,12 +146,7 @@ Public Class EntryExitTests
         Assert.Equal("　システム停止中です。　あんしんメールを送信出来ません。　", u.Messages(0))
         Assert.Equal({"Inの件名", "Outの件名"}, App.Mails.Select(Function(x) x.Subject))
         Assert.StartsWith("入室　山田" & vbCrLf & "Inの本文" & vbCrLf, App.Mails(0).Body)
-        Dim rows As New List(Of String)
-        Dim r As System.Data.SqlServerCe.SqlCeDataReader = New SQLinoutrecord().InOutrecordNext_Read(Format(Date.Now, "yyyy/MM"))
-        Do While r.Read()
-            rows.Add(r("CardId").ToString & r("InOutkbn").ToString & r("InDay").ToString)
-        Loop
-        Assert.Equal({Card & "1" & Format(Date.Now, "yyyyMMdd"), Card & "3" & Format(Date.Now, "yyyyMMdd")}, rows)
+        Assert.Equal({Card & "1" & Format(Date.Now, "yyyyMMdd"), Card & "3" & Format(Date.Now, "yyyyMMdd")}, Records())
     End Sub
 
     <Fact>

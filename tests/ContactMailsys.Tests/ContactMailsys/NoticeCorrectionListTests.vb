@@ -37,10 +37,10 @@ Public Class NoticeCorrectionListTests
     End Function
 
     <Theory>
-    <InlineData(True)>
-    <InlineData(False)>
-    Public Sub Notice_AllFamilies_AllOrRepresentativeAddresses(allAddresses As Boolean)
-        SeedFamilies()
+    <InlineData(True, 587)>
+    <InlineData(False, 465)>
+    Public Sub Notice_AllFamilies_AllOrRepresentativeAddresses(allAddresses As Boolean, port As Integer)
+        SeedFamilies(port)
         Ui.Run(Sub(ui)
                    Dim f As NoticeMailSend = OpenNotice(Ui.ShowMain())
                    Assert.Equal({"お知らせ登録した全てのお家", "0001  山田さん　のお家", "0003  鈴木さん　のお家"}, f.ComboAddress.Items.Cast(Of String))
@@ -52,8 +52,9 @@ Public Class NoticeCorrectionListTests
         Dim m As List(Of Received) = App.Mails
         Assert.Equal(If(allAddresses, {"a@example.com", "b@example.com"}, {"a@example.com"}), m(0).Rcpt)
         Assert.Equal({"c@example.com"}, m(1).Rcpt)
+        Assert.True(m(0).Tls)
         Assert.Equal(2, m.Count)
-        Assert.Equal("山田さん" & vbCrLf & "Contactの本文", m(0).Body)
+        Assert.Equal("山田さん" & vbCrLf & "Contactの本文", m(0).Body.TrimEnd())
     End Sub
 
     <Theory>
@@ -61,6 +62,7 @@ Public Class NoticeCorrectionListTests
     <InlineData(465)>
     Public Sub Notice_OneFamily_ByPortRoute(port As Integer)
         SeedFamilies(port)
+        App.OtherInPort(port)
         Dim u As Ui = Ui.Run(Sub(ui)
                                  Dim f As NoticeMailSend = OpenNotice(Ui.ShowMain())
                                  f.ComboAddress.SelectedIndex = 2
@@ -134,6 +136,12 @@ Public Class NoticeCorrectionListTests
     <Fact>
     Public Sub Correction_CorrectsEntryTimeAndMails()
         SeedFamilies()
+        ' A third address kept without "@" (accepted at the prompt) reaches no one; the others still get the mail.
+        Dim kept As New SQLCardID
+        kept.CardID_Get("1")
+        kept.mdb_Mail3 = "grandma"
+        kept.mdb_InOutMailSend3 = "True"
+        kept.CardID_UpDate(0, "1")
         Dim u As Ui = Ui.Run(Sub(ui)
                                  Dim main As MainForm = Ui.ShowMain()
                                  Dim f As CancelInOut = OpenCorrection(main, "1")
@@ -150,6 +158,7 @@ Public Class NoticeCorrectionListTests
         Assert.Equal(" 訂正メールを配信しました。　", u.Messages(1))
         Dim m As Received = App.Mails.Single
         Assert.Equal({"a@example.com", "b@example.com"}, m.Rcpt)
+        Assert.True(m.Tls)
         Assert.Equal("Correctionの件名", m.Subject)
         Assert.Equal("入室訂正　山田さん　14:05に、入室しました。" & vbCrLf & "Correctionの本文", m.Body)
         Dim c As New SQLCardID
@@ -161,10 +170,17 @@ Public Class NoticeCorrectionListTests
     <Fact>
     Public Sub Correction_CancelEntryOffersExitCancel_OverSsl()
         SeedFamilies(465)
+        App.OtherInPort(465)
         Dim u As Ui = Ui.Run(Sub(ui)
                                  Dim main As MainForm = Ui.ShowMain()
                                  Assert.Equal(Drawing.Color.DodgerBlue, main.PanelInfo.Controls("1").BackColor)
                                  Dim f As CancelInOut = OpenCorrection(main, "1")
+                                 ' A student without times in between: nothing to cancel, no time shown.
+                                 f = OpenCorrection(main, "2")
+                                 Assert.False(f.CheckInCancel.Enabled)
+                                 Assert.Equal("0", f.NumericOutTimeHH.Text)
+                                 f = OpenCorrection(main, "1")
+                                 Assert.True(f.CheckInCancel.Enabled And f.CheckOutCancel.Enabled)
                                  Click(f.CheckInCancel)
                                  Assert.True(f.CheckOutCancel.Checked)
                                  f.BtnUpdate.PerformClick()
@@ -204,6 +220,7 @@ Public Class NoticeCorrectionListTests
         s.mdb_CardReader = "True"
         s.SystemMst_UpDate()
         App.SeedStudent("7", "田中", 10, 10, "08:15", cardId:="0011223344556677")
+        App.SeedStudent("8", "中村", 10, 47, "09:00", "10:00", cardId:="8899AABBCCDDEEFF")
         Dim reader As String = Path.GetTempFileName
         File.WriteAllText(reader, "0011223344556677")
         Environment.SetEnvironmentVariable("FELICA_READER", reader)
@@ -218,6 +235,10 @@ Public Class NoticeCorrectionListTests
                    Assert.Equal("田中", f.TextName.Text)
                    Assert.Equal("08", f.NumericInTimeHH.Text)
                    Assert.False(f.CheckOutCancel.Enabled)
+                   File.WriteAllText(reader, "8899AABBCCDDEEFF")
+                   f.BtnCardRead.PerformClick()
+                   Assert.Equal("10", f.NumericOutTimeHH.Text)
+                   Assert.True(f.CheckOutCancel.Enabled)
                End Sub)
     End Sub
 

@@ -50,6 +50,8 @@ Public Class SchoolMasterTests
                                  Assert.Equal("localhost", f.TextMailInHost.Text)
                                  Assert.Equal("6", f.TextTimer3.Text)
                                  f.TextPlnaName.Text = "さくら塾 本校"
+                                 f.TextMailOutSubject.Text = ""
+                                 f.TextMailOutBody.Text = "本日の退室です。"
                                  f.BtnUpdate.PerformClick()
                                  Assert.Equal("さくら塾 本校", main.LabelPlnaName.Text)
                              End Sub, DialogResult.OK, DialogResult.Yes, DialogResult.Yes)
@@ -60,6 +62,7 @@ Public Class SchoolMasterTests
         Assert.Equal(Format(Date.Now, "yyyyMMdd"), s.mdb_SettingDate)
         Assert.Equal(CStr(Drawing.ColorTranslator.ToWin32(Drawing.Color.FromArgb(255, 200, 100))), s.mdb_Color)
         Assert.Equal(587, s.mdb_MailRegistPort)
+        Assert.Equal("本日の退室です。", s.mdb_MailOutBody)
     End Sub
 
     <Theory>
@@ -103,6 +106,17 @@ Public Class SchoolMasterTests
                End Sub)
     End Sub
 
+    ''' <summary>Brings the button's tab to the front and clicks the button.</summary>
+    Private Shared Sub Press(f As SystemMaintenance, button As String)
+        Dim b As Control = f.Controls.Find(button, True)(0)
+        Dim page As Control = b.Parent
+        Do Until TypeOf page Is TabPage
+            page = page.Parent
+        Loop
+        CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
+        CType(b, Button).PerformClick()
+    End Sub
+
     <Theory>
     <InlineData("BtnTstInMail", "In", "入室　○○○○さん")>
     <InlineData("BtnTstOutMail", "Out", "退室　○○○○さん")>
@@ -113,34 +127,32 @@ Public Class SchoolMasterTests
         App.SeedSchool(10)
         Dim u As Ui = Ui.Run(Sub(ui)
                                  Dim f As SystemMaintenance = Open(Ui.ShowMain())
-                                 Dim b As Control = f.Controls.Find(button, True)(0)
-                                 Dim page As Control = b.Parent
-                                 Do Until TypeOf page Is TabPage
-                                     page = page.Parent
-                                 Loop
-                                 CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
-                                 CType(b, Button).PerformClick()
+                                 Press(f, button)
                              End Sub, "parent@example.com")
         Assert.Equal(" テストメールを配信しました。　", u.Messages(1))
         Dim m As Received = App.Mails.Single
         Assert.Equal({"parent@example.com"}, m.Rcpt)
+        Assert.True(m.Tls)
         Assert.Equal(kind & "の件名", m.Subject)
         Assert.Equal(nameLine & vbCrLf & kind & "の本文", m.Body)
     End Sub
 
     <Fact>
-    Public Sub TestMail_WithoutNameLine_RefusesEmptyAndMalformedAddress()
+    Public Sub TestMail_WithoutNameLine_RefusesEmptyAndMalformedAddress_ReportsFailedSend()
         Dim s As SQLSysTemMst = App.SeedSchool(10)
         s.mdb_MailAddName = "False"
+        s.mdb_MailOutPassword = "wrong"
         s.SystemMst_UpDate()
         Dim u As Ui = Ui.Run(Sub(ui)
                                  Dim f As SystemMaintenance = Open(Ui.ShowMain())
                                  f.BtnTstInMail.PerformClick()
                                  f.BtnTstInMail.PerformClick()
                                  f.BtnTstInMail.PerformClick()
-                             End Sub, "", DialogResult.OK, "parent.example.com", DialogResult.OK, "parent@example.com")
+                                 Press(f, "BtnTstOutMail")
+                             End Sub, "", DialogResult.OK, "parent.example.com", DialogResult.OK, "parent@example.com", DialogResult.OK, "parent@example.com")
         Assert.Equal(" キャンセル又は、送信先のメールアドレスが入力されていません。　", u.Messages(1))
         Assert.Equal(" テスト送信先のメールアドレスの形式が違います。　", u.Messages(3))
+        Assert.StartsWith(" テストメールの配信に失敗しました。　", u.Messages(7))
         Assert.Equal("Inの本文", App.Mails.Single.Body)
     End Sub
 End Class

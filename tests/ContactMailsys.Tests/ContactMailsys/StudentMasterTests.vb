@@ -151,6 +151,7 @@ Public Class StudentMasterTests
     <InlineData(465)>
     Public Sub RegistrationMail_GoesToEveryTypedAddress(port As Integer)
         App.SeedSchool(10, port:=port)
+        App.OtherInPort(port)
         Dim u As Ui = Ui.Run(Sub(ui)
                                  Dim f As CardMaintenance = Open(Ui.ShowMain())
                                  TypeNumber(f, "0003")
@@ -162,6 +163,7 @@ Public Class StudentMasterTests
         Assert.Equal(" 登録完了メールを配信しました。　", u.Messages(1))
         Dim m As Received = App.Mails.Single
         Assert.Equal({"mother@example.com", "father@example.com"}, m.Rcpt)
+        Assert.True(m.Tls)
         Assert.Equal("Registの件名", m.Subject)
         Assert.StartsWith("鈴木さんのお家の方へ" & vbCrLf & vbCrLf & "Registの本文", m.Body)
     End Sub

@@ -85,6 +85,28 @@ Public Class SystemStartTests
     End Sub
 
     <Fact>
+    Public Sub Start_UpdateCheckComparesTimes_SkipsWhatHasNone()
+        App.SeedSchool(10)
+        Dim server As String = Path.Combine(App.Vendor, "newap", "update-check.txt")
+        Dim local As String = Path.Combine(Path.GetDirectoryName(GetType(MainForm).Assembly.Location), "update-check.txt")
+        File.WriteAllText(server, "")
+        File.WriteAllText(local, "")
+        ' The same day, the server's copy at 9 o'clock and this one at 10: as text, "9:00" sorts after "10:00".
+        File.SetLastWriteTime(server, Date.Today.AddHours(9))
+        File.SetLastWriteTime(local, Date.Today.AddHours(10))
+        ' A folder is listed too, but has no modification time to ask for.
+        Dim folder As String = Path.Combine(App.Vendor, "newap", "archive")
+        Directory.CreateDirectory(folder)
+        Try
+            Dim u As Ui = Ui.Run(Sub(ui) Assert.Equal("運転中", Start(ui).LabelDriving.Text), DialogResult.Yes)
+            Assert.Single(u.Messages)
+        Finally
+            Directory.Delete(folder)
+            File.Delete(local)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Start_NewerVersionOnServerStartsApplicationCopy()
         App.SeedSchool(10)
         Dim newer As String = Path.Combine(App.Vendor, "newap", "ContactMailsys.exe")

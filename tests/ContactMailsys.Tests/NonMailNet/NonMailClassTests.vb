@@ -18,25 +18,28 @@ Public Class NonMailClassTests
         Return pth
     End Function
 
+    ''' <summary>Lines that start with a dot (a lone one twice) and a dot run mid-line.</summary>
+    Private Const MailText As String = "山田さんが入室しました。" & vbCrLf & "." & vbCrLf & "." & vbCrLf & ".以上..."
+
     Private Sub SendPlain(subj As String, Optional fils As String = "")
         Call New NonMailClass().SmtpSend("localhost", MailFixture.Smtp, MailFixture.User, MailFixture.Pass, "塾 <school@localhost>",
                                          "to1@example.com, 保護者 <to2@example.com>", "cc1@example.com", "bcc1@example.com",
-                                         subj, "山田さんが入室しました。" & vbCrLf & "." & vbCrLf & "以上", fils, "LOGIN")
+                                         subj, MailText, fils, "LOGIN")
     End Sub
 
     <Fact>
     Public Sub SmtpSend_DeliversWholeMessage()
         Dim att As String = Attachment()
-        SendPlain("入室のお知らせ", att)
+        SendPlain("ｱﾝｼﾝﾒｰﾙ", att)
         Dim mail As String = M.LastMail
         For Each a As String In {"to1", "to2", "cc1", "bcc1"}
             Assert.Contains("X-Envelope-To: <" & a & "@example.com>", mail)
         Next
         Assert.Equal(1, mail.Split({"bcc1@"}, StringSplitOptions.None).Length - 1)
-        Assert.Contains("Subject: =?ISO-2022-JP?B?" & Convert.ToBase64String(Jis.GetBytes("入室のお知らせ")) & "?=", mail)
+        Assert.Contains("Subject: =?ISO-2022-JP?B?" & Convert.ToBase64String(Jis.GetBytes("ｱﾝｼﾝﾒｰﾙ")) & "?=", mail)
         Assert.Contains("To: <to1@example.com>," & vbCrLf & vbTab & "=?ISO-2022-JP?B?" & Convert.ToBase64String(Jis.GetBytes("保護者")) & "?=<to2@example.com>", mail)
         Assert.Contains("Cc: <cc1@example.com>", mail)
-        Assert.Contains("山田さんが入室しました。" & vbCrLf & "." & vbCrLf & "以上" & vbCrLf, Jis.GetString(Encoding.ASCII.GetBytes(mail)))
+        Assert.Contains(MailText & vbCrLf, Jis.GetString(Encoding.ASCII.GetBytes(mail)))
         Dim s As Integer = mail.IndexOf(vbCrLf & vbCrLf, mail.IndexOf("Content-Disposition: attachment;")) + 4
         Assert.Equal(File.ReadAllBytes(att), Convert.FromBase64String(mail.Substring(s, mail.IndexOf(vbCrLf & "--", s) - s)))
     End Sub
@@ -69,7 +72,7 @@ Public Class NonMailClassTests
         Dim retr As String = New NonMailClass().PopRecv("localhost", MailFixture.Pops, MailFixture.User, MailFixture.Pass, "RETR " & n, True, True)
         Assert.StartsWith("+OK", retr)
         Assert.Contains("Subject: pop" & vbCrLf, retr)
-        Assert.EndsWith("以上" & vbCrLf & vbCrLf & "." & vbCrLf, retr)
+        Assert.EndsWith("以上..." & vbCrLf & vbCrLf & "." & vbCrLf, retr)
     End Sub
 
     <Fact>
@@ -93,7 +96,7 @@ Public Class NonMailClassTests
         Assert.Equal("<to1@example.com>,保護者<to2@example.com>", tadr)
         Assert.Equal("<cc1@example.com>", cadr)
         Assert.Equal("入室のお知らせ", subj)
-        Assert.Equal("山田さんが入室しました。" & vbCrLf & "." & vbCrLf & "以上" & vbCrLf, body)
+        Assert.Equal(MailText & vbCrLf, body)
         Assert.Equal("", fils)
     End Sub
 
@@ -101,11 +104,11 @@ Public Class NonMailClassTests
     Public Sub PopData_QuotedPrintableBody()
         Dim mail As String = "+OK" & vbCrLf & "From: a@example.com" & vbCrLf & "Subject: =?UTF-8?B?" & Convert.ToBase64String(Encoding.UTF8.GetBytes("件名")) & "?=" & vbCrLf &
             "Content-Type: text/plain; charset=""utf-8""" & vbCrLf & "Content-Transfer-Encoding: quoted-printable" & vbCrLf & vbCrLf &
-            "=E3=81=93=E3=82=93=" & vbCrLf & "=E3=81=AB=E3=81=A1=E3=81=AF a=3Db" & vbCrLf & "." & vbCrLf
+            "=E3=81=93=E3=82=93=" & vbCrLf & "=E3=81=AB=E3=81=A1=E3=81=AF a=3Db c+d %41" & vbCrLf & "." & vbCrLf
         Dim fadr As String = "", tadr As String = "", cadr As String = "", subj As String = "", body As String = "", fils As String = "", pths As String = ""
         Call New NonMailClass().PopData(mail, fadr, tadr, cadr, subj, body, fils, pths)
         Assert.Equal("件名", subj)
-        Assert.Equal("こんにちは a=b", body)
+        Assert.Equal("こんにちは a=b c+d %41", body)
     End Sub
 
     <Fact>
