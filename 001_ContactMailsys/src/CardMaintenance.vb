@@ -463,6 +463,8 @@ Public Class CardMaintenance
         'メールアドレスに|:などの記号を入れるために、""で括る対応
         Dim posAt As String = address
         Dim mailAddress() As String = posAt.Split(New Char() {"@"c}, 2)
+        ' An address without "@" reaches no one, so it gives no recipient.
+        If mailAddress.Length < 2 Then Return ""
         Return """" & mailAddress(0) & """@" & mailAddress(1)
 
     End Function
@@ -481,7 +483,7 @@ Public Class CardMaintenance
             If Me.TextMail1.Text <> "" Then
                 If IsValidMailAddress(TextMail1.Text) Then
                     mm.To.Add(New System.Net.Mail.MailAddress(TextMail1.Text))
-                Else
+                ElseIf TextMail1.Text.Contains("@") Then
                     mm.To.Add(CreateMailAddress(TextMail1.Text))
                 End If
             End If
@@ -489,7 +491,7 @@ Public Class CardMaintenance
             If Me.TextMail2.Text <> "" Then
                 If IsValidMailAddress(TextMail2.Text) Then
                     mm.To.Add(New System.Net.Mail.MailAddress(TextMail2.Text))
-                Else
+                ElseIf TextMail2.Text.Contains("@") Then
                     mm.To.Add(CreateMailAddress(TextMail2.Text))
                 End If
             End If
@@ -497,7 +499,7 @@ Public Class CardMaintenance
             If Me.TextMail3.Text <> "" Then
                 If IsValidMailAddress(TextMail3.Text) Then
                     mm.To.Add(New System.Net.Mail.MailAddress(TextMail3.Text))
-                Else
+                ElseIf TextMail3.Text.Contains("@") Then
                     mm.To.Add(CreateMailAddress(TextMail3.Text))
                 End If
             End If
@@ -505,7 +507,7 @@ Public Class CardMaintenance
             If Me.TextMail4.Text <> "" Then
                 If IsValidMailAddress(TextMail4.Text) Then
                     mm.To.Add(New System.Net.Mail.MailAddress(TextMail4.Text))
-                Else
+                ElseIf TextMail4.Text.Contains("@") Then
                     mm.To.Add(CreateMailAddress(TextMail4.Text))
                 End If
             End If
@@ -513,7 +515,7 @@ Public Class CardMaintenance
             If Me.TextMail5.Text <> "" Then
                 If IsValidMailAddress(TextMail5.Text) Then
                     mm.To.Add(New System.Net.Mail.MailAddress(TextMail5.Text))
-                Else
+                ElseIf TextMail5.Text.Contains("@") Then
                     mm.To.Add(CreateMailAddress(TextMail5.Text))
                 End If
             End If
@@ -521,7 +523,7 @@ Public Class CardMaintenance
             If Me.TextMail6.Text <> "" Then
                 If IsValidMailAddress(TextMail6.Text) Then
                     mm.To.Add(New System.Net.Mail.MailAddress(TextMail6.Text))
-                Else
+                ElseIf TextMail6.Text.Contains("@") Then
                     mm.To.Add(CreateMailAddress(TextMail6.Text))
                 End If
             End If

@@ -346,6 +346,8 @@ JoinEnd:
 
         'メールアドレスを生成
         Dim MA() As String = address.Split(New Char() {"@"c}, 2)
+        ' An address without "@" reaches no one, so it gives no recipient.
+        If MA.Length < 2 Then Return ""
 
         Return """" & MA(0) & """@" & MA(1)
     End Function
@@ -355,42 +357,42 @@ JoinEnd:
         If CradIDAccess.mdb_InOutMailSend1 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail1) = True Then
                 email.[To].Add(New MailAddress(CradIDAccess.mdb_Mail1))
-            Else
+            ElseIf CradIDAccess.mdb_Mail1.Contains("@") Then
                 email.[To].Add(CreateMailAddress(CradIDAccess.mdb_Mail1))
             End If
         End If
         If CradIDAccess.mdb_InOutMailSend2 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail2) = True Then
                 email.[To].Add(New MailAddress(CradIDAccess.mdb_Mail2))
-            Else
+            ElseIf CradIDAccess.mdb_Mail2.Contains("@") Then
                 email.[To].Add(CreateMailAddress(CradIDAccess.mdb_Mail2))
             End If
         End If
         If CradIDAccess.mdb_InOutMailSend3 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail3) = True Then
                 email.[To].Add(New MailAddress(CradIDAccess.mdb_Mail3))
-            Else
+            ElseIf CradIDAccess.mdb_Mail3.Contains("@") Then
                 email.[To].Add(CreateMailAddress(CradIDAccess.mdb_Mail3))
             End If
         End If
         If CradIDAccess.mdb_InOutMailSend4 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail4) = True Then
                 email.[To].Add(New MailAddress(CradIDAccess.mdb_Mail4))
-            Else
+            ElseIf CradIDAccess.mdb_Mail4.Contains("@") Then
                 email.[To].Add(CreateMailAddress(CradIDAccess.mdb_Mail4))
             End If
         End If
         If CradIDAccess.mdb_InOutMailSend5 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail5) = True Then
                 email.[To].Add(New MailAddress(CradIDAccess.mdb_Mail5))
-            Else
+            ElseIf CradIDAccess.mdb_Mail5.Contains("@") Then
                 email.[To].Add(CreateMailAddress(CradIDAccess.mdb_Mail5))
             End If
         End If
         If CradIDAccess.mdb_InOutMailSend6 = True Then
             If IsValidMailAddress(CradIDAccess.mdb_Mail6) = True Then
                 email.[To].Add(New MailAddress(CradIDAccess.mdb_Mail6))
-            Else
+            ElseIf CradIDAccess.mdb_Mail6.Contains("@") Then
                 email.[To].Add(CreateMailAddress(CradIDAccess.mdb_Mail6))
             End If
         End If

@@ -32,8 +32,9 @@ Public Class NoticeMailSend
 
         lsMail = address
         ' The split makes at most two parts, so any later "@" stays in the domain part. An address
-        ' with no "@" leaves one part, and split(1) throws.
+        ' with no "@" leaves one part and reaches no one, so it gives no recipient.
         split = lsMail.Split(New Char() {"@"c}, 2)
+        If split.Length < 2 Then Return ""
         Return """" & split(0) & """@" & split(1)
     End Function
     Public Function SendMail(ByVal wMod As String, ByVal wName As String) As Boolean
@@ -69,7 +70,7 @@ Public Class NoticeMailSend
             If wMailAddress(1) <> "" Then
                 If IsValidMailAddress(wMailAddress(1)) = True Then
                     wMail.[To].Add(New System.Net.Mail.MailAddress(wMailAddress(1)))
-                Else
+                ElseIf wMailAddress(1).Contains("@") Then
                     wMail.[To].Add(CreateMailAddress(wMailAddress(1)))
                 End If
             End If
@@ -77,35 +78,35 @@ Public Class NoticeMailSend
                 If wMailAddress(2) <> "" Then
                     If IsValidMailAddress(wMailAddress(2)) = True Then
                         wMail.[To].Add(New System.Net.Mail.MailAddress(wMailAddress(2)))
-                    Else
+                    ElseIf wMailAddress(2).Contains("@") Then
                         wMail.[To].Add(CreateMailAddress(wMailAddress(2)))
                     End If
                 End If
                 If wMailAddress(3) <> "" Then
                     If IsValidMailAddress(wMailAddress(3)) = True Then
                         wMail.[To].Add(New System.Net.Mail.MailAddress(wMailAddress(3)))
-                    Else
+                    ElseIf wMailAddress(3).Contains("@") Then
                         wMail.[To].Add(CreateMailAddress(wMailAddress(3)))
                     End If
                 End If
                 If wMailAddress(4) <> "" Then
                     If IsValidMailAddress(wMailAddress(4)) = True Then
                         wMail.[To].Add(New System.Net.Mail.MailAddress(wMailAddress(4)))
-                    Else
+                    ElseIf wMailAddress(4).Contains("@") Then
                         wMail.[To].Add(CreateMailAddress(wMailAddress(4)))
                     End If
                 End If
                 If wMailAddress(5) <> "" Then
                     If IsValidMailAddress(wMailAddress(5)) = True Then
                         wMail.[To].Add(New System.Net.Mail.MailAddress(wMailAddress(5)))
-                    Else
+                    ElseIf wMailAddress(5).Contains("@") Then
                         wMail.[To].Add(CreateMailAddress(wMailAddress(5)))
                     End If
                 End If
                 If wMailAddress(6) <> "" Then
                     If IsValidMailAddress(wMailAddress(6)) = True Then
                         wMail.[To].Add(New System.Net.Mail.MailAddress(wMailAddress(6)))
-                    Else
+                    ElseIf wMailAddress(6).Contains("@") Then
                         wMail.[To].Add(CreateMailAddress(wMailAddress(6)))
                     End If
                 End If
