@@ -47,7 +47,7 @@ Public Class CardMaintenance
         CradIDAccess.Mdb_Init()
     End Sub
     Private Sub CardMaintenance_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
-        If e.KeyChar = Chr(13) Then ' エンターキーが押された時の処理
+        If e.KeyChar = Chr(Keys.Enter) Then ' エンターキーが押された時の処理
             e.Handled = True ' これを行わないとビープ音が鳴る
         End If
     End Sub
@@ -70,20 +70,19 @@ Public Class CardMaintenance
         Me.TextMail5.Text = ""
         Me.TextMail6.Text = ""
 
-        ' Checked is Boolean, so 0 converts to False.
-        Me.CheckInOutMailSend1.Checked = 0
-        Me.CheckInOutMailSend2.Checked = 0
-        Me.CheckInOutMailSend3.Checked = 0
-        Me.CheckInOutMailSend4.Checked = 0
-        Me.CheckInOutMailSend5.Checked = 0
-        Me.CheckInOutMailSend6.Checked = 0
+        Me.CheckInOutMailSend1.Checked = False
+        Me.CheckInOutMailSend2.Checked = False
+        Me.CheckInOutMailSend3.Checked = False
+        Me.CheckInOutMailSend4.Checked = False
+        Me.CheckInOutMailSend5.Checked = False
+        Me.CheckInOutMailSend6.Checked = False
 
-        Me.CheckNoticeMailSend1.Checked = 0
-        Me.CheckNoticeMailSend2.Checked = 0
-        Me.CheckNoticeMailSend3.Checked = 0
-        Me.CheckNoticeMailSend4.Checked = 0
-        Me.CheckNoticeMailSend5.Checked = 0
-        Me.CheckNoticeMailSend6.Checked = 0
+        Me.CheckNoticeMailSend1.Checked = False
+        Me.CheckNoticeMailSend2.Checked = False
+        Me.CheckNoticeMailSend3.Checked = False
+        Me.CheckNoticeMailSend4.Checked = False
+        Me.CheckNoticeMailSend5.Checked = False
+        Me.CheckNoticeMailSend6.Checked = False
 
         Me.TextCardNo.Focus()
         Me.TextCardIDsv.Text = ""
@@ -390,7 +389,7 @@ Public Class CardMaintenance
                     CradIDAccess.CardID_Add(Me.TextCardID.Text)
                 Else
                     If Me.TextCardIDsv.Text = "" Then
-                        CradIDAccess.CardID_UpDate(0, Me.TextCardID.Text)
+                        CradIDAccess.CardID_UpDate(Mode.Modify, Me.TextCardID.Text)
                     Else
                         ' mdb_CardID is set to the newly read IDm before the mode 1 update, which
                         ' is given the student number rather than the card ID.

@@ -294,7 +294,7 @@ JoinEnd:
                                             End If
                                         End If
                                     End If
-                                    If CradIDAccess.CardID_UpDate(0, wIDMs) = True Then
+                                    If CradIDAccess.CardID_UpDate(Mode.Modify, wIDMs) = True Then
                                         LabelInCnt.Text = wIn
                                         LabelOutCnt.Text = wOutCnt
                                         LabelInOutRoom.Text = ExcuteCase
@@ -1004,7 +1004,7 @@ JoinEnd:
                 If CradIDAccess.mdb_CardID = "" Then
                     CradIDAccess.CardID_Add(wCareId)
                 Else
-                    If CradIDAccess.CardID_UpDate(0, wCareId) = False Then
+                    If CradIDAccess.CardID_UpDate(Mode.Modify, wCareId) = False Then
                         SystemStop()
                     End If
                 End If
@@ -1179,7 +1179,7 @@ JoinEnd:
                 If CradIDAccess.mdb_CardID = "" Then
                     CradIDAccess.CardID_Add(tmpSender.Name)
                 Else
-                    If CradIDAccess.CardID_UpDate(0, tmpSender.Name) = False Then
+                    If CradIDAccess.CardID_UpDate(Mode.Modify, tmpSender.Name) = False Then
                         SystemStop()
                     End If
                 End If
@@ -1338,7 +1338,7 @@ JoinEnd:
                             InOutrecord_Put("1")
                         End If
                     End If
-                    If CradIDAccess.CardID_UpDate(0, SprCardID) = True Then
+                    If CradIDAccess.CardID_UpDate(Mode.Modify, SprCardID) = True Then
                         Timer3.Stop()
                         Timer3.Interval = SystemMstAccess.mdb_Timer3 * 1000
                         Timer3.Start()

@@ -484,9 +484,9 @@ Public Class SQLCardID
 
    End Function
    ''' <summary>
-   ''' wKbn 0 matches the row by CardId; every other value matches it by CardNo. The SET list also
-   ''' rewrites CardId and CardNo, so wKey must hold the old key while the properties hold the new
-   ''' values.
+   ''' wKbn Mode.Modify (0) matches the row by CardId; every other value matches it by CardNo. The SET
+   ''' list also rewrites CardId and CardNo, so wKey must hold the old key while the properties hold
+   ''' the new values.
    ''' </summary>
    Public Function CardID_UpDate(ByVal wKbn As Integer, ByVal wKey As String) As Boolean
 
@@ -532,7 +532,7 @@ Public Class SQLCardID
                         "LocationY = " & mdb_LocationY
 
                ' Both keys are escaped the same way. Only the column named in WHERE differs.
-               If wKbn = 0 Then
+               If wKbn = Mode.Modify Then
                    mSQL = mSQL & " WHERE CardId = '" & SqlEsc(wKey) & "'"
                Else
                    mSQL = mSQL & " WHERE CardNo = '" & SqlEsc(wKey) & "'"

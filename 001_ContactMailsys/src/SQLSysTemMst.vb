@@ -741,7 +741,7 @@ Public Class SQLSysTemMst
             sqlSendStringBuilder = "UPDATE SystemMst SET "
             ' cd = 1 comes first so that every following column can start with ", ". Removing it
             ' would leave a comma directly after SET.
-            sqlSendStringBuilder += "cd = " & 1
+            sqlSendStringBuilder += "cd = " & mdb_SystemMstKey
 
             ' An empty or Nothing value is written as '', so the column becomes an empty string
             ' rather than NULL.
@@ -1051,7 +1051,7 @@ Public Class SQLSysTemMst
             sqlSendStringBuilder += ", UserCD = '" & SqlQuote(mdb_UserCD) & "'"
             ' This must be the same key as mdb_SystemMstKey and the cd value written by
             ' SystemMst_Add.
-            sqlSendStringBuilder += " WHERE cd = " & 1
+            sqlSendStringBuilder += " WHERE cd = " & mdb_SystemMstKey
 
             cn.ConnectionString = cstOleDB
             cn.Open()
@@ -1125,7 +1125,7 @@ Public Class SQLSysTemMst
                             & "'" & SqlQuote(mdb_MailContactHost) & "', " & mdb_MailContactPort & ", '" & SqlQuote(mdb_MailContactUser) & "', '" & SqlQuote(mdb_MailContactPassword) & "', " _
                             & "'" & SqlQuote(mdb_MailRegistSubject) & "', '" & SqlQuote(mdb_MailRegistBody) & "', '" & SqlQuote(mdb_MailRegistAddress) & "', " _
                             & "'" & SqlQuote(mdb_MailRegistHost) & "', " & mdb_MailRegistPort & ", '" & SqlQuote(mdb_MailRegistUser) & "', '" & SqlQuote(mdb_MailRegistPassword) & "', " _
-                            & "'" & SqlQuote(mdb_MailAddName) & "', " & mdb_Timer2 & ", " & mdb_Timer3 & ", '" & SqlQuote(mdb_LastDay) & "', '" & SqlQuote(mdb_Color) & "', '" & SqlQuote(mdb_CardReader) & "', '" & SqlQuote(mdb_SettingDate) & "', '" & SqlQuote(mdb_RegistrationDate) & "', '" & SqlQuote(mdb_UserCD) & "', '" & SqlQuote(mdb_HDVolNo) & "', " & 1 & ")"
+                            & "'" & SqlQuote(mdb_MailAddName) & "', " & mdb_Timer2 & ", " & mdb_Timer3 & ", '" & SqlQuote(mdb_LastDay) & "', '" & SqlQuote(mdb_Color) & "', '" & SqlQuote(mdb_CardReader) & "', '" & SqlQuote(mdb_SettingDate) & "', '" & SqlQuote(mdb_RegistrationDate) & "', '" & SqlQuote(mdb_UserCD) & "', '" & SqlQuote(mdb_HDVolNo) & "', " & mdb_SystemMstKey & ")"
 
             ' ExecuteReader runs the INSERT. A failure, such as a duplicate key if the table
             ' defines one, goes to the Catch block, which shows a message and returns False.
