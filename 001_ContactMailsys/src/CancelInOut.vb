@@ -20,7 +20,7 @@ Public Class CancelInOut
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub CardMaintenance_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _
+    Private Sub CancelInOut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _
         Me.KeyDown
         ' Enter moves focus to the next control and Shift+Enter to the previous one; Ctrl+Enter is
         ' left alone. KeyPreview lets the form see the key before the focused control.
@@ -56,7 +56,7 @@ Public Class CancelInOut
     ''' <param name="sender">Object型</param>
     ''' <param name="e">KeyPressExent型</param>
     ''' <remarks>Enter キーを無効にしている</remarks>
-    Private Sub CardMaintenance_KeyPress(ByVal sender As System.Object, _
+    Private Sub CancelInOut_KeyPress(ByVal sender As System.Object, _
             ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         ' KeyDown already moves focus on Enter. Marking the character handled keeps it from
         ' reaching the control.

@@ -36,7 +36,7 @@ Public Class InOutlist
     Dim wPageCnt As Integer
 
 
-    Private Sub CardMaintenance_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub InOutlist_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Not e.Control Then
                 ' KeyPreview lets this see Enter from every control; Shift+Enter moves backward,
