@@ -528,7 +528,7 @@ Public Class SQLSysTemMst
     '戻値：なし
     '----------------------------------------------------------------------
     Public Sub Mdb_Init()
-        mdb_PlnaName = "" 'U3 ADD
+        mdb_PlnaName = ""
 
         mdb_PostNo = ""
         mdb_Address1 = ""
@@ -635,7 +635,7 @@ Public Class SQLSysTemMst
 
                 ' A NULL column gives DBNull, whose ToString is "". NULLs therefore arrive as
                 ' empty strings, never as Nothing.
-                mdb_PlnaName = dr("PlnaName").ToString 'S U3 CHG
+                mdb_PlnaName = dr("PlnaName").ToString
                 mdb_PostNo = dr("PostNo").ToString
                 mdb_Address1 = dr("Address1").ToString
                 mdb_Address2 = dr("Address2").ToString
@@ -703,7 +703,7 @@ Public Class SQLSysTemMst
 
                 ' Only the name is reset here. Call Mdb_Init first if every field must be empty
                 ' when no row exists.
-                mdb_PlnaName = "" 'U3 CHG
+                mdb_PlnaName = ""
             End If
 
         Catch ex As Exception
