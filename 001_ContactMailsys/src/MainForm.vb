@@ -93,7 +93,7 @@ Public Class MainForm
         Dim msAsm As System.Reflection.Assembly
         Dim CreateYMD As String
         Dim ExeAddPath As String
-        Dim exePath As String
+        Dim wDataPath As String
         Dim ver As System.Version
         Dim LoadInterface As String
         Dim wProcessing As Boolean
@@ -127,24 +127,24 @@ Public Class MainForm
         Label1.Text = Format(DateTime.Now, "HH:mm:ss")
         Timer1.Interval = 1000
         Timer1.Start()
-        exePath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & "\Dormevel\ContactMailsys"
+        wDataPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & "\Dormevel\ContactMailsys"
         Kyotu.cstOleDB = "Data Source=" & System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & "\Dormevel\ContactMailsys\DB\ContactMailsysDB.sdf;Password=DB_PASSWORD;Persist Security Info=True;"
         '---DBファイル格納パス名取得
-        wPath = iniRead.IniFileRead("system", "mdbFolder", "", exePath)
+        wPath = iniRead.IniFileRead("system", "mdbFolder", "", wDataPath)
         If wPath = "" Then
             MessageBox.Show("　初期設定ファイル読み込みエラー　", "あんしんメール入退室配信ソフト")
             GoTo JoinEnd
         End If
-        wPath = exePath & "\" & wPath
+        wPath = wDataPath & "\" & wPath
         '----DBファイルバックアップ先パス名取得
-        wPathBK = iniRead.IniFileRead("system", "mdbBKFolder", "", exePath)
+        wPathBK = iniRead.IniFileRead("system", "mdbBKFolder", "", wDataPath)
         If wPathBK = "" Then
             MessageBox.Show("　バックアック先取得エラー　", "あんしんメール入退室配信ソフト")
             GoTo JoinEnd
         End If
-        wPathBK = exePath & "\" & wPathBK
+        wPathBK = wDataPath & "\" & wPathBK
         '----DB名
-        wDBName = iniRead.IniFileRead("system", "mdb", "", exePath)
+        wDBName = iniRead.IniFileRead("system", "mdb", "", wDataPath)
         If wDBName = "" Then
             MessageBox.Show("　データベース名取得エラー　", "あんしんメール入退室配信ソフト")
             GoTo JoinEnd
@@ -1492,7 +1492,7 @@ N1:
         Dim Flg As Boolean = False
 
         Dim Mypath As String
-        Dim FtpPath As String
+        Dim MyFilePath As String
         Dim UpdateApcation As String
         Dim wFilePath As String
 
@@ -1513,9 +1513,9 @@ N1:
             For intI = 0 To FTPFileName.Count - 1
                 MyFileName = FTPFileName.Item(intI).ToString.Substring(61, Len(FTPFileName.Item(intI).ToString) - 61).Trim
                 If Len(MyFileName) > 5 Then
-                    FtpPath = Mypath & "\" & MyFileName
+                    MyFilePath = Mypath & "\" & MyFileName
                     '　サーバー側のファイルが新しいかどうか調べる
-                    If (FTPUpDateGet(MyFileName) > MyUpDateGet(FtpPath)) Then
+                    If (FTPUpDateGet(MyFileName) > MyUpDateGet(MyFilePath)) Then
                         Flg = True
                     End If
 
@@ -1524,9 +1524,9 @@ N1:
 
             If Flg = True Then
                 ProgressStatus.Close()
-                Dim WittDlg As New UpDateDialog
+                Dim UpDateDlg As New UpDateDialog
                 ' 更新確認ダイアログを表示する
-                If WittDlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                If UpDateDlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     '--CopyProgram
                     ProcessStart(Mypath)
                     Me.Close()

@@ -139,11 +139,11 @@ Public Class NoticeMailSend
         Dim Nonmail As New NonMailNet.NonMailClass
         Dim wRet As Boolean
         Dim wMail As System.Net.Mail.MailMessage
-        Dim bodyg As String
+        Dim wMailTo As String
         Dim wBody As String
         Dim TOaddress As String
 
-        bodyg = ""
+        wMailTo = ""
         wRet = True
         wMail = New System.Net.Mail.MailMessage
         wMail.From = New System.Net.Mail.MailAddress(SystemMstAccess.mdb_MailContactAddress)
@@ -162,54 +162,54 @@ Public Class NoticeMailSend
                 wRet = False
                 Exit Function
             End If
-            bodyg = TOaddress
+            wMailTo = TOaddress
         Else
             If wMailAddress(1) <> "" Then
                 If IsValidMailAddress(wMailAddress(1)) = True Then
-                    bodyg = wMailAddress(1)
+                    wMailTo = wMailAddress(1)
                 Else
-                    bodyg = CreateMailAddress(wMailAddress(1))
+                    wMailTo = CreateMailAddress(wMailAddress(1))
                 End If
             End If
             If RadioAllMail.Checked = True Then
                 If wMailAddress(2) <> "" Then
-                    If bodyg.Length <> 0 Then bodyg = bodyg & ","
+                    If wMailTo.Length <> 0 Then wMailTo = wMailTo & ","
                     If IsValidMailAddress(wMailAddress(2)) = True Then
-                        bodyg = bodyg & wMailAddress(2)
+                        wMailTo = wMailTo & wMailAddress(2)
                     Else
-                        bodyg = bodyg & CreateMailAddress(wMailAddress(2))
+                        wMailTo = wMailTo & CreateMailAddress(wMailAddress(2))
                     End If
                 End If
                 If wMailAddress(3) <> "" Then
-                    If bodyg.Length <> 0 Then bodyg = bodyg & ","
+                    If wMailTo.Length <> 0 Then wMailTo = wMailTo & ","
                     If IsValidMailAddress(wMailAddress(3)) = True Then
-                        bodyg = bodyg & wMailAddress(3)
+                        wMailTo = wMailTo & wMailAddress(3)
                     Else
-                        bodyg = bodyg & CreateMailAddress(wMailAddress(3))
+                        wMailTo = wMailTo & CreateMailAddress(wMailAddress(3))
                     End If
                 End If
                 If wMailAddress(4) <> "" Then
-                    If bodyg.Length <> 0 Then bodyg = bodyg & ","
+                    If wMailTo.Length <> 0 Then wMailTo = wMailTo & ","
                     If IsValidMailAddress(wMailAddress(4)) = True Then
-                        bodyg = bodyg & wMailAddress(4)
+                        wMailTo = wMailTo & wMailAddress(4)
                     Else
-                        bodyg = bodyg & CreateMailAddress(wMailAddress(4))
+                        wMailTo = wMailTo & CreateMailAddress(wMailAddress(4))
                     End If
                 End If
                 If wMailAddress(5) <> "" Then
-                    If bodyg.Length <> 0 Then bodyg = bodyg & ","
+                    If wMailTo.Length <> 0 Then wMailTo = wMailTo & ","
                     If IsValidMailAddress(wMailAddress(5)) = True Then
-                        bodyg = bodyg & wMailAddress(5)
+                        wMailTo = wMailTo & wMailAddress(5)
                     Else
-                        bodyg = bodyg & CreateMailAddress(wMailAddress(5))
+                        wMailTo = wMailTo & CreateMailAddress(wMailAddress(5))
                     End If
                 End If
                 If wMailAddress(6) <> "" Then
-                    If bodyg.Length <> 0 Then bodyg = bodyg & ","
+                    If wMailTo.Length <> 0 Then wMailTo = wMailTo & ","
                     If IsValidMailAddress(wMailAddress(6)) = True Then
-                        bodyg = bodyg & wMailAddress(6)
+                        wMailTo = wMailTo & wMailAddress(6)
                     Else
-                        bodyg = bodyg & CreateMailAddress(wMailAddress(6))
+                        wMailTo = wMailTo & CreateMailAddress(wMailAddress(6))
                     End If
                 End If
             End If
@@ -226,7 +226,7 @@ Public Class NoticeMailSend
                         SystemMstAccess.mdb_MailContactUser, _
                         SystemMstAccess.mdb_MailContactPassword, _
                         SystemMstAccess.mdb_MailContactAddress, _
-                        bodyg, _
+                        wMailTo, _
                         "", _
                         "", _
                         TextMailSubject.Text, _

@@ -327,17 +327,16 @@ Public Class SystemMaintenance
         ' This form is TopMost. It is lowered while the InputBox is open so the prompt can appear
         ' above it, then raised again.
         Me.TopMost = False
-        Dim str As String = InputBox("　テスト送信先のメールアドレスを入力して下さい。　" & vbCrLf & vbCrLf & _
+        Dim SendMailAddress As String = InputBox("　テスト送信先のメールアドレスを入力して下さい。　" & vbCrLf & vbCrLf & _
                                      "　件名、本文のイメージが確認出来ます。 ", "あんしんメール入退室配信ソフト")
         Me.TopMost = True
 
-        Dim SendMeilAdoress As String = str
         ' InputBox returns an empty string on Cancel, so Cancel and blank input are handled the
         ' same way.
-        If SendMeilAdoress = "" Then
+        If SendMailAddress = "" Then
             MessageBox.Show(" キャンセル又は、送信先のメールアドレスが入力されていません。　", "あんしんメール入退室配信ソフト")
             Return False
-        ElseIf IsValidMailAddress(SendMeilAdoress) = False Then
+        ElseIf IsValidMailAddress(SendMailAddress) = False Then
             MessageBox.Show(Me, " テスト送信先のメールアドレスの形式が違います。　", "あんしんメール入退室配信ソフト")
             TextPlnaName.Focus()
             Return False
@@ -346,7 +345,7 @@ Public Class SystemMaintenance
 
         'メール作成
         Dim msg As Net.Mail.MailMessage = New Net.Mail.MailMessage()
-        msg.To.Add(New Net.Mail.MailAddress(SendMeilAdoress))
+        msg.To.Add(New Net.Mail.MailAddress(SendMailAddress))
         'メール送信元
         msg.From = New Net.Mail.MailAddress(wAddress)
         'メール件名・本文
@@ -407,15 +406,14 @@ Public Class SystemMaintenance
         SendMail465 = True
 
         Me.TopMost = False
-        Dim str As String = InputBox("　テスト送信先のメールアドレスを入力して下さい。　" & vbCrLf & vbCrLf & _
+        Dim SendMailAddress As String = InputBox("　テスト送信先のメールアドレスを入力して下さい。　" & vbCrLf & vbCrLf & _
                                      "　件名、本文のイメージが確認出来ます。 ", "あんしんメール入退室配信ソフト")
         Me.TopMost = True
 
-        Dim SendMeilAdoress As String = str
-        If SendMeilAdoress = "" Then
+        If SendMailAddress = "" Then
             MessageBox.Show(" キャンセル又は、送信先のメールアドレスが入力されていません。　", "あんしんメール入退室配信ソフト")
             Return False
-        ElseIf IsValidMailAddress(SendMeilAdoress) = False Then
+        ElseIf IsValidMailAddress(SendMailAddress) = False Then
             MessageBox.Show(Me, " テスト送信先のメールアドレスの形式が違います。　", "あんしんメール入退室配信ソフト")
             TextPlnaName.Focus()
             Return False
@@ -433,7 +431,7 @@ Public Class SystemMaintenance
         Try
             NonMailClass.SmtpSend(wHost, wPort, _
                             wUser, wPassword, _
-                            wAddress, SendMeilAdoress, "", "", _
+                            wAddress, SendMailAddress, "", "", _
                             wSubJect, SendMailBody, "", "LOGIN", True, "SSL")
         Catch ex As Exception
             MessageBox.Show(" テストメールの配信に失敗しました。　" & ex.Message, "あんしんメール入退室配信ソフト")

@@ -696,7 +696,7 @@ Public Class NonMailClass
                 End If
             End If
             If apop = True Then
-                Dim rtn As String = POP_CreateCRAM_MD5(apm, pass)
+                Dim rtn As String = POP_CreateAPOP_MD5(apm, pass)
                 rsp = POP_WriteAndRead(ServerStream, "APOP " & user & " " & rtn & vbCrLf)
                 If rsp.IndexOf("+OK") <> 0 Then
                     Throw New Exception("APOPエラー:" & rsp)
@@ -745,14 +745,14 @@ Public Class NonMailClass
         End Try
     End Function
 
-    Private Function POP_CreateCRAM_MD5(dat As String, pas As String) As String
+    Private Function POP_CreateAPOP_MD5(dat As String, pas As String) As String
         ' APOP digest: MD5 of timestamp followed by password, as 32 lowercase hex digits.
-        Dim byt1 As Byte() = System.Text.Encoding.ASCII.GetBytes(dat & pas)
-        Dim byt2 As New System.Security.Cryptography.MD5CryptoServiceProvider()
-        Dim byt3 As Byte() = byt2.ComputeHash(byt1)
+        Dim sec As Byte() = System.Text.Encoding.ASCII.GetBytes(dat & pas)
+        Dim md5 As New System.Security.Cryptography.MD5CryptoServiceProvider()
+        Dim cod As Byte() = md5.ComputeHash(sec)
         Dim sb As New System.Text.StringBuilder()
         Dim b As Byte
-        For Each b In byt3
+        For Each b In cod
             sb.Append(b.ToString("x2"))
         Next
         Return sb.ToString()
