@@ -28,8 +28,6 @@ Public Class CardIDList
             .RowHeadersWidth = 20
 
         End With
-        Dim MDD As Integer
-        MDD = 0
         Dim CardIDColmn As New DataGridViewTextBoxColumn
         With CardIDColmn
             .DataPropertyName = "CardID"
@@ -46,7 +44,6 @@ Public Class CardIDList
         ' and OutRoom follow at 21 and 22. Inserting or moving a column here shifts every index
         ' read there.
         DataGridView.Columns.Add(CardIDColmn)
-        MDD = 0
         Dim CardNoColmn As New DataGridViewTextBoxColumn
         With CardNoColmn
             .DataPropertyName = "CardNo"
@@ -57,7 +54,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(CardNoColmn)
-        MDD = 0
         Dim NameColmn As New DataGridViewTextBoxColumn
         With NameColmn
             .DataPropertyName = "Name"
@@ -66,7 +62,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(NameColmn)
-        MDD = 0
         Dim AInOutMailSend1Colmn As New DataGridViewCheckBoxColumn
         With AInOutMailSend1Colmn
             .DataPropertyName = "InOutMailSend1"
@@ -78,7 +73,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AInOutMailSend1Colmn)
-        MDD = 0
         Dim ANoticeMailSend1Colmn As New DataGridViewCheckBoxColumn
         With ANoticeMailSend1Colmn
             .DataPropertyName = "NoticeMailSend1"
@@ -87,7 +81,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(ANoticeMailSend1Colmn)
-        MDD = 0
         Dim AMail1Colmn As New DataGridViewTextBoxColumn
         With AMail1Colmn
             .DataPropertyName = "Mail1"
@@ -96,7 +89,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AMail1Colmn)
-        MDD = 0
         '-------------------------
         Dim AInOutMailSend2Colmn As New DataGridViewCheckBoxColumn
         With AInOutMailSend2Colmn
@@ -106,7 +98,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AInOutMailSend2Colmn)
-        MDD = 0
         Dim ANoticeMailSend2Colmn As New DataGridViewCheckBoxColumn
         With ANoticeMailSend2Colmn
             .DataPropertyName = "NoticeMailSend2"
@@ -115,7 +106,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(ANoticeMailSend2Colmn)
-        MDD = 0
         Dim AMail2Colmn As New DataGridViewTextBoxColumn
         With AMail2Colmn
             .DataPropertyName = "Mail2"
@@ -124,7 +114,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AMail2Colmn)
-        MDD = 0
         '-------------------------
         Dim AInOutMailSend3Colmn As New DataGridViewCheckBoxColumn
         With AInOutMailSend3Colmn
@@ -134,7 +123,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AInOutMailSend3Colmn)
-        MDD = 0
         Dim ANoticeMailSend3Colmn As New DataGridViewCheckBoxColumn
         With ANoticeMailSend3Colmn
             .DataPropertyName = "NoticeMailSend3"
@@ -143,7 +131,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(ANoticeMailSend3Colmn)
-        MDD = 0
         Dim AMail3Colmn As New DataGridViewTextBoxColumn
         With AMail3Colmn
             .DataPropertyName = "Mail3"
@@ -152,7 +139,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AMail3Colmn)
-        MDD = 0
 
         '-------------------------
         Dim AInOutMailSend4Colmn As New DataGridViewCheckBoxColumn
@@ -163,7 +149,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AInOutMailSend4Colmn)
-        MDD = 0
         Dim ANoticeMailSend4Colmn As New DataGridViewCheckBoxColumn
         With ANoticeMailSend4Colmn
             .DataPropertyName = "NoticeMailSend4"
@@ -172,7 +157,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(ANoticeMailSend4Colmn)
-        MDD = 0
         Dim AMail4Colmn As New DataGridViewTextBoxColumn
         With AMail4Colmn
             .DataPropertyName = "Mail4"
@@ -181,7 +165,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AMail4Colmn)
-        MDD = 0
         '-------------------------
         Dim AInOutMailSend5Colmn As New DataGridViewCheckBoxColumn
         With AInOutMailSend5Colmn
@@ -191,7 +174,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AInOutMailSend5Colmn)
-        MDD = 0
         Dim ANoticeMailSend5Colmn As New DataGridViewCheckBoxColumn
         With ANoticeMailSend5Colmn
             .DataPropertyName = "NoticeMailSend5"
@@ -200,7 +182,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(ANoticeMailSend5Colmn)
-        MDD = 0
         Dim AMail5Colmn As New DataGridViewTextBoxColumn
         With AMail5Colmn
             .DataPropertyName = "Mail5"
@@ -210,7 +191,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AMail5Colmn)
-        MDD = 0
 
         '-------------------------
         Dim AInOutMailSend6Colmn As New DataGridViewCheckBoxColumn
@@ -221,7 +201,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AInOutMailSend6Colmn)
-        MDD = 0
         Dim ANoticeMailSend6Colmn As New DataGridViewCheckBoxColumn
         With ANoticeMailSend6Colmn
             .DataPropertyName = "NoticeMailSend6"
@@ -230,7 +209,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(ANoticeMailSend6Colmn)
-        MDD = 0
         Dim AMail6Colmn As New DataGridViewTextBoxColumn
         With AMail6Colmn
             .DataPropertyName = "Mail6"
@@ -240,7 +218,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(AMail6Colmn)
-        MDD = 0
         Dim InRoomColmn As New DataGridViewTextBoxColumn
         With InRoomColmn
             .DataPropertyName = "InRoom"
@@ -251,7 +228,6 @@ Public Class CardIDList
             .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter '指定したセルの文字位置（中央）
         End With
         DataGridView.Columns.Add(InRoomColmn)
-        MDD = 0
         Dim OutRoomColmn As New DataGridViewTextBoxColumn
         With OutRoomColmn
             .DataPropertyName = "OutRoom"

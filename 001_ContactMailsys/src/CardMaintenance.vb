@@ -460,8 +460,7 @@ Public Class CardMaintenance
     End Sub
     Public Shared Function CreateMailAddress(ByVal address As String) As String
         'メールアドレスに|:などの記号を入れるために、""で括る対応
-        Dim posAt As String = address
-        Dim mailAddress() As String = posAt.Split(New Char() {"@"c}, 2)
+        Dim mailAddress() As String = address.Split(New Char() {"@"c}, 2)
         ' An address without "@" reaches no one, so it gives no recipient.
         If mailAddress.Length < 2 Then Return ""
         Return """" & mailAddress(0) & """@" & mailAddress(1)

@@ -1164,7 +1164,7 @@ JoinEnd:
     Public Sub LabelAlignment(ByVal ix As Integer, ByVal iy As Integer, ByVal wName As String)
         Dim iPy As Long
         Dim iPx As Long
-        Dim ctl As Label = New Label
+        Dim ctl As Label
         iPy = 10 + (iy * 37)
         iPx = 10 + (ix * 115)
         ctl = CType(PanelInfo.Controls.Item(wName), Label)
@@ -1386,7 +1386,6 @@ JoinEnd:
         On Error GoTo N1
         Dim request As FtpWebRequest
         Dim response As FtpWebResponse
-        Dim rowCount As Integer
         Dim sr As StreamReader
         Dim strBuffer As ArrayList = New ArrayList()
 
@@ -1414,13 +1413,9 @@ JoinEnd:
         ' StreamReaderでレスポンスどり
         sr = New StreamReader(response.GetResponseStream())
 
-        ' ファイル数を初期化
-        rowCount = 0
-
         strBuffer.Clear()
         Do While (sr.EndOfStream = False)
             strBuffer.Add(sr.ReadLine)
-            rowCount += 1
         Loop
 
         ' StreamReaderをクローズする
@@ -1446,7 +1441,6 @@ N1:
 
         ' FTPサーバー上のファイルの更新日時を取得する
         Dim uriString As String = Kyotu.cstUpserver & wFilename
-        Dim downloadFileName As String = ""
 
         ' 対象ファイルのURIを指定する
         Dim uri As New Uri(uriString)
@@ -1486,7 +1480,6 @@ N1:
         System.Diagnostics.Process.Start(stCurrentDir & "\ApplicationCopy.exe")
     End Sub
     Private Sub ApplicationUpdate()
-        Dim outbuffer As New InitialProcedure
         Dim FTPFileName As ArrayList
         Dim MyFileName As String
         Dim Flg As Boolean = False
@@ -1499,7 +1492,7 @@ N1:
         Try
 
             wFilePath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & "\Dormevel\ContactMailsys"
-            UpdateApcation = outbuffer.IniFileRead("UPDATE", "NewApChek", "", wFilePath)
+            UpdateApcation = iniRead.IniFileRead("UPDATE", "NewApChek", "", wFilePath)
             If UpdateApcation = "N" Then
                 Exit Sub
             End If

@@ -27,13 +27,11 @@ Public Class NoticeMailSend
         Return True
     End Function
     Public Shared Function CreateMailAddress(ByVal address As String) As String
-        Dim lsMail As String
         Dim split() As String
 
-        lsMail = address
         ' The split makes at most two parts, so any later "@" stays in the domain part. An address
         ' with no "@" leaves one part and reaches no one, so it gives no recipient.
-        split = lsMail.Split(New Char() {"@"c}, 2)
+        split = address.Split(New Char() {"@"c}, 2)
         If split.Length < 2 Then Return ""
         Return """" & split(0) & """@" & split(1)
     End Function
@@ -259,12 +257,12 @@ Public Class NoticeMailSend
                 For i = 0 To 6
                     wMailAddress(i) = ""
                 Next
-                If CType(rs("NoticeMailSend1").ToString, Boolean) Then wMailAddress(1) = CType(rs("Mail1").ToString, String)
-                If CType(rs("NoticeMailSend2").ToString, Boolean) Then wMailAddress(2) = CType(rs("Mail2").ToString, String)
-                If CType(rs("NoticeMailSend3").ToString, Boolean) Then wMailAddress(3) = CType(rs("Mail3").ToString, String)
-                If CType(rs("NoticeMailSend4").ToString, Boolean) Then wMailAddress(4) = CType(rs("Mail4").ToString, String)
-                If CType(rs("NoticeMailSend5").ToString, Boolean) Then wMailAddress(5) = CType(rs("Mail5").ToString, String)
-                If CType(rs("NoticeMailSend6").ToString, Boolean) Then wMailAddress(6) = CType(rs("Mail6").ToString, String)
+                If CType(rs("NoticeMailSend1").ToString, Boolean) Then wMailAddress(1) = rs("Mail1").ToString
+                If CType(rs("NoticeMailSend2").ToString, Boolean) Then wMailAddress(2) = rs("Mail2").ToString
+                If CType(rs("NoticeMailSend3").ToString, Boolean) Then wMailAddress(3) = rs("Mail3").ToString
+                If CType(rs("NoticeMailSend4").ToString, Boolean) Then wMailAddress(4) = rs("Mail4").ToString
+                If CType(rs("NoticeMailSend5").ToString, Boolean) Then wMailAddress(5) = rs("Mail5").ToString
+                If CType(rs("NoticeMailSend6").ToString, Boolean) Then wMailAddress(6) = rs("Mail6").ToString
                 ' With the main-address option, the first non-empty slot in order 1 to 6 moves
                 ' into slot 1 and the rest are cleared. If only Mail3 is enabled, Mail3 is the one
                 ' recipient.
@@ -424,7 +422,7 @@ Public Class NoticeMailSend
                (CType(rs("NoticeMailSend6").ToString, Boolean)) Then
                 ' Send1HomeAddress relies on this four-digit padding when it reads the first four
                 ' characters.
-                Me.ComboAddress.Items.Add(CType(rs("CardNo").ToString, String).PadLeft(4, "0"c) & "  " & CType(rs("Name").ToString, String) & "さん　のお家")
+                Me.ComboAddress.Items.Add(rs("CardNo").ToString.PadLeft(4, "0"c) & "  " & rs("Name").ToString & "さん　のお家")
             End If
         Loop While rs.Read()
         rs.Close()

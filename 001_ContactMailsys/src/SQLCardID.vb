@@ -711,7 +711,7 @@ Public Class SQLCardID
            ' of CardIff. Rows where that column is NULL are not counted, because NULL <> '' is
            ' never true in SQL.
            od.CommandText = "SELECT Count(*) FROM CardIff WHERE " & wColName & "<>''"
-           CardNO_CntGet = CInt(CStr(od.ExecuteScalar))
+           CardNO_CntGet = CInt(od.ExecuteScalar)
 
        Catch ex As Exception
            MsgBox("生徒マスタ件数取得エラー　" & vbCrLf & vbCrLf & ErrorToString(), _

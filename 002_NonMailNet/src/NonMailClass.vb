@@ -469,12 +469,11 @@ Public Class NonMailClass
         End Try
     End Sub
 
-    Private Function SMTP_EHLO_Check(rst As String, key As String) As String
-        Dim tmp As String = rst
-        Dim res() As String = tmp.Split(vbCr) '___Cr
+    Private Function SMTP_EHLO_Check(rst As String, key As String) As Boolean
+        Dim res() As String = rst.Split(vbCr) '___Cr
         For i As Integer = 0 To res.Length - 1
-            Dim aut As Object = res(i).ToUpper.IndexOf("AUTH")
-            Dim mtr As Object = res(i).ToUpper.IndexOf(key)
+            Dim aut As Integer = res(i).ToUpper.IndexOf("AUTH")
+            Dim mtr As Integer = res(i).ToUpper.IndexOf(key)
             ' True when the key sits after "AUTH" on any CR-separated line, and also on a line
             ' with no "AUTH" at all, since IndexOf then gives -1. For example, "250-AUTH PLAIN
             ' LOGIN" has AUTH at 4 and LOGIN at 15, so it gives True. Matching is by substring, so
@@ -1194,8 +1193,7 @@ Public Class NonMailClass
     End Function
 
     Private Function POP_QuotedPrintable(str As String, enm As String) As String
-        Dim infcc As String = str
-        Dim ratcc As String = infcc
+        Dim ratcc As String = str
         Dim pstr As Integer
         Dim pcnt As Integer
 
